@@ -6,28 +6,31 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 
-    Dim CL As jwc_tenp_read
+    Dim CL As New jwc_tenp_read
 
     '範囲内複数図形
-    Dim Czukei As jwc_tenp_read
+    Dim Czukei As New jwc_tenp_read
 
     'フォルダ名
     Dim strFoldName As String
 
+    'ホストが書き出す要素ファイル名
+    Dim strFileName As String = "jwc_temp.txt"
+
     'DATAバッファー
-    Dim strWbuff As StringBuilder
+    Dim strWbuff As New StringBuilder
 
     '--------------------------
     '交点座標配列作成用
-    Private dblCrossX As ArrayList
+    Private dblCrossX As New ArrayList
     ''' <summary>
     ''' Both lists are filled by the search steps and then walked once by each checked mark step.
     ''' They are never cleared here, because the form closes after one run.
     ''' </summary>
-    Private dblCrossY As ArrayList
+    Private dblCrossY As New ArrayList
 
     'その他変数
-    Private strErrorMessage() As String
+    Private strErrorMessage(10) As String
     Private intErrorNo As Integer
     Private blnCheckState As Boolean        '17/OCT/2014
 

@@ -785,6 +785,36 @@ no_Exit:
 on_Exit:
     End Function
 
+    '**********************
+    '   座標回転メソッド
+    '   引数: dblCX,dblCY 回転中心
+    '         dblX,dblY   回転する座標（回転後の座標を返す）
+    '         dblKakudo   回転角度（度、反時計回り）
+    '**********************
+    Private Sub MojiRotation(ByVal dblCX As Double, ByVal dblCY As Double, ByRef dblX As Double, ByRef dblY As Double, ByVal dblKakudo As Double)
+        Dim pntKaiten As JwwDataGlobal.Point
+
+        pntKaiten = JwwDataModify.MovePoint(dblX, dblY, dblCX, dblCY, , , , , dblKakudo * RAD_CHANGE)
+        dblX = pntKaiten.dblX
+        dblY = pntKaiten.dblY
+    End Sub
+
+    '**********************
+    '   文字列幅メソッド
+    '   引数: strMoji     文字列
+    '         strHaba     文字種の文字幅
+    '         strKankaku  文字種の文字間隔
+    '   戻り: 文字列の幅
+    '**********************
+    Private Function Moji_Wide(ByVal strMoji As String, ByVal strHaba As String, ByVal strKankaku As String) As Double
+        Dim udtMoji As JwwDataGlobal.Moji = Nothing
+
+        udtMoji.strString = strMoji
+        udtMoji.dblSizeX = Val(strHaba)
+        udtMoji.dblKankaku = Val(strKankaku)
+        Return JwwDataModify.GetTextLength(udtMoji)
+    End Function
+
     Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
 
     End Sub
