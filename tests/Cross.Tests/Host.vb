@@ -1,0 +1,68 @@
+Imports System.Reflection
+Imports Cross
+
+' Test helper: a working folder laid out as the host leaves it (jwc_temp.txt, Czukei.dat,
+' cross.dat), the program's window started in it, and every message box it shows, read and closed.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Friend Class Host
+    Implements IDisposable
+
+    Public ReadOnly Folder As String
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly OldFolder As String
+    Private WithEvents Closer As New Timer With {.Interval = 50}
+
+    Public Sub New(jwcTemp As String, Optional czukei As String = Nothing)
+        Folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        If jwcTemp IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "jwc_temp.txt"), jwcTemp)
+        If czukei IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "Czukei.dat"), czukei)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cross.dat"), Path.Combine(Folder, "cross.dat"))
+        OldFolder = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Folder
+        Closer.Start()
+    End Sub
+
+    ' A sample file of stubs/, as the host would write it.
+    Public Shared Function Sample(name As String) As String
+        Return File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "stubs", name))
+    End Function
+
+    Public Function Start() As Form1
+        Dim form As New Form1
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    ' Presses 実行 and returns the lines written to temp.txt (Nothing when none was written).
+    Public Function Run(form As Form1) As String()
+        form.Button1.PerformClick()
+        Application.DoEvents()
+        Dim temp As String = Path.Combine(Folder, "temp.txt")
+        If Not File.Exists(temp) Then Return Nothing
+        Return File.ReadAllLines(temp).Where(Function(l) l <> "").ToArray()
+    End Function
+
+    Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
+        For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            Select Case open.GetType().Name
+                Case "MessageBoxForm"
+                    Messages.Add(CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open)))
+                    open.Close()
+                Case "DialogForm"
+                    open.AcceptButton.PerformClick()
+            End Select
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Closer.Stop()
+        For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            open.Dispose()
+        Next
+        Environment.CurrentDirectory = OldFolder
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
