@@ -42,7 +42,17 @@ Friend Class Host
         Application.DoEvents()
         Dim temp As String = Path.Combine(Folder, "temp.txt")
         If Not File.Exists(temp) Then Return Nothing
-        Return File.ReadAllLines(temp).Where(Function(l) l <> "").ToArray()
+        Return File.ReadAllLines(temp).Where(Function(l) l <> "").Select(AddressOf Tidy).ToArray()
+    End Function
+
+    ' Rounds every number of a command line to 6 decimals, so that 3.0000000000000004 reads 3.
+    Private Shared Function Tidy(line As String) As String
+        Return String.Join(" ", line.Split(" "c).Select(
+            Function(word)
+                Dim value As Double
+                If Not Double.TryParse(word, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, value) Then Return word
+                Return (Math.Round(value, 6) + 0.0).ToString(Globalization.CultureInfo.InvariantCulture)
+            End Function))
     End Function
 
     Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
