@@ -150,9 +150,9 @@ Partial Public Class Form1
             If CheckBox34.Checked = True AndAlso ((UBound(.JwcTempData.SudtSen) <> 0) And CBool(UBound(.JwcTempData.SudtEnko))) Then
                 For lngI = 1 To UBound(.JwcTempData.SudtSen)
                     For lngJ = 1 To UBound(.JwcTempData.SudtEnko)
-                        ' Only elements with dblHenpei 0 go to the line crossing. Any other value
-                        ' just sets blnEnkoCross, which adds the warning to the final message.
-                        If .JwcTempData.SudtEnko(lngJ).dblHenpei = 0.0# Then
+                        ' Only circles and arcs (dblHenpei 1) go to the line crossing. Ellipses
+                        ' just set blnEnkoCross, which adds the warning to the final message.
+                        If .JwcTempData.SudtEnko(lngJ).dblHenpei = 1.0# Then
                             Cross_Circle_Line(.JwcTempData.SudtEnko(lngJ), .JwcTempData.SudtSen(lngI))
                         Else
                             blnEnkoCross = True
@@ -174,7 +174,6 @@ Partial Public Class Form1
                         ' value sets blnEnkoCross instead.
                         If .JwcTempData.SudtEnko(lngI).dblHenpei = 1.0# Then
                             Cross_Circle_to_Circle(.JwcTempData.SudtEnko(lngI), .JwcTempData.SudtEnko(lngJ))
-                            lngCrossCount += 1
                         Else
                             blnEnkoCross = True
                         End If

@@ -563,7 +563,8 @@ Partial Public Class Form1
                 '交点として設定
                 dblCrossX.Add(pntTouraji.dblX)
                 dblCrossY.Add(pntTouraji.dblY)
-
+                '交点カウントを加算
+                lngCrossCount = lngCrossCount + 1
             End If
         ElseIf dblTouraji > 0 Then
             '円と垂線は交わり無い場合

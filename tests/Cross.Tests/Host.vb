@@ -24,6 +24,12 @@ Friend Class Host
         Closer.Start()
     End Sub
 
+    ' A selection as the host writes it: text kinds 1-10 and layer 0, pen 1, type 1, then the elements.
+    Public Shared Function Selection(ParamArray elements() As String) As String
+        Return String.Join(vbLf, {"hq", "hcw 2 4 6 8 10 12 14 16 18 20", "hcd 0 1 0 0 0 0 0 0 0 0",
+                                  "hcc 1 2 3 4 5 6 7 8 9 1", "lg0", "ly0", "lc1", "lt1"}.Concat(elements)) & vbLf
+    End Function
+
     ' A sample file of stubs/, as the host would write it.
     Public Shared Function Sample(name As String) As String
         Return File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "stubs", name))
