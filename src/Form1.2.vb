@@ -593,8 +593,10 @@ Partial Public Class Form1
         If wnk > 180 Then
             ' Totals over 180 wrap by 360 into the negative range, e.g. 170 + 30 = 200 gives -160.
             KakudoHosei = -180 + (dblKakudo + dblAddKakudo - 180)
-        ElseIf wnk < 180 Then
+        ElseIf wnk < -180 Then
             KakudoHosei = 180 + (dblKakudo + dblAddKakudo + 180)
+        Else
+            KakudoHosei = wnk
         End If
 
     End Function

@@ -48,10 +48,10 @@ Partial Public Class Form1
         Col_No = ""
         buff = ""
 
-        ' An intLineType above 2 replaces every element's type, and 2 or less keeps the stored
+        ' An intLineType above 0 replaces every element's type, and 0 keeps the stored
         ' type. It is written once up front so the forced type is already set for texts, points
         ' and solids, which never write lt themselves.
-        If intLineType > 2 Then
+        If intLineType > 0 Then
             strWbuff.Append("lt")
             strWbuff.Append(CStr(intLineType))
             strWbuff.Append(vbCrLf)
@@ -109,7 +109,7 @@ Partial Public Class Form1
                         buff = .JwcTempData.SudtSen(i).shtType
                         ' buff tracks the stored type, not the one written, so the forced type is
                         ' written again each time the stored type changes.
-                        If intLineType > 2 Then
+                        If intLineType > 0 Then
                             strWbuff.Append("lt")
                             strWbuff.Append(CStr(intLineType))
                             strWbuff.Append(vbCrLf)
@@ -119,6 +119,8 @@ Partial Public Class Form1
                             strWbuff.Append(vbCrLf)
                         End If
                     End If
+                    '線は空白で始まる
+                    strWbuff.Append(" ")
                     strWbuff.Append(CStr(Xs))
                     strWbuff.Append(" ")
                     strWbuff.Append(CStr(Ys))
@@ -169,7 +171,7 @@ Partial Public Class Form1
                     End If
                     If buff <> CStr(.JwcTempData.SudtEnko(i).shtType) Then
                         buff = .JwcTempData.SudtEnko(i).shtType
-                        If intLineType > 2 Then
+                        If intLineType > 0 Then
                             strWbuff.Append("lt")
                             strWbuff.Append(CStr(intLineType))
                             strWbuff.Append(vbCrLf)
@@ -310,13 +312,14 @@ Partial Public Class Form1
                         strWbuff.Append(CStr(intLineColor))
                         strWbuff.Append(vbCrLf)
                     End If
-                    ' A sum above 180 is brought back by 360: 170 + 30 = 200 becomes -160.
+                    ' A sum outside -180 to 180 is brought back by 360: 170 + 30 = 200 becomes -160,
+                    ' and -100 - 90 = -190 becomes 170.
                     ' KatamukiKaku is worked out for every point but written only when shtType is
                     ' not 0.
                     If .JwcTempData.Sudtten(i).dblKaitenKaku + dbl_Kakudo > 180 Then
                         KatamukiKaku = -180 + (.JwcTempData.Sudtten(i).dblKaitenKaku + dbl_Kakudo - 180)
                     ElseIf .JwcTempData.Sudtten(i).dblKaitenKaku + dbl_Kakudo < -180 Then
-                        KatamukiKaku = 180 - (.JwcTempData.Sudtten(i).dblKaitenKaku + dbl_Kakudo + 180)
+                        KatamukiKaku = 180 + (.JwcTempData.Sudtten(i).dblKaitenKaku + dbl_Kakudo + 180)
                     Else
                         KatamukiKaku = (.JwcTempData.Sudtten(i).dblKaitenKaku + dbl_Kakudo)
                     End If
@@ -496,7 +499,7 @@ Partial Public Class Form1
                     End If
                     If buff <> CStr(.JwcTempData.SudtSunpou(i).SudtSen.shtType) Then
                         buff = .JwcTempData.SudtSunpou(i).SudtSen.shtType
-                        If intLineType > 2 Then
+                        If intLineType > 0 Then
                             strWbuff.Append("lt")
                             strWbuff.Append(CStr(intLineType))
                             strWbuff.Append(vbCrLf)
@@ -511,6 +514,7 @@ Partial Public Class Form1
                     ' text part writes no lg or ly, so it keeps the layers of its own line.
                     strWbuff.Append("msg")
                     strWbuff.Append(vbCrLf)
+                    strWbuff.Append(" ")
                     strWbuff.Append(CStr(Xs))
                     strWbuff.Append(" ")
                     strWbuff.Append(CStr(Ys))
