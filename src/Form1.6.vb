@@ -214,7 +214,7 @@ Partial Public Class Form1
 				' it.
 				lngPgCount = lngPgCount + 1
 				Select Case True
-					Case CheckBox8.Checked
+					Case CheckBox10.Checked
 						If ComboBox1.SelectedIndex = -1 Then
 							intErrorNo = 1
 							ComboBox1.Focus()
@@ -245,7 +245,7 @@ Partial Public Class Form1
 						' Both ends of the range are allowed, so -180 and 180 pass. Text that Val
 						' cannot read becomes 0 and also passes.
 						If Val(TextBox10.Text) < -180 Or Val(TextBox10.Text) > 180 Then
-							intErrorNo = 4
+							intErrorNo = 5
 							TextBox10.Focus()
 							Exit Function
 						End If
@@ -278,7 +278,7 @@ Partial Public Class Form1
 							Exit Function
 						End If
 						If Val(TextBox11.Text) < -180 Or Val(TextBox11.Text) > 180 Then
-							intErrorNo = 4
+							intErrorNo = 5
 							TextBox11.Focus()
 							Exit Function
 						End If
@@ -311,7 +311,7 @@ Partial Public Class Form1
 							Exit Function
 						End If
 						If Val(TextBox12.Text) < -180 Or Val(TextBox12.Text) > 180 Then
-							intErrorNo = 4
+							intErrorNo = 5
 							TextBox12.Focus()
 							Exit Function
 						End If
@@ -352,7 +352,7 @@ Partial Public Class Form1
 							Exit Function
 						End If
 						If Val(TextBox13.Text) < -180 Or Val(TextBox13.Text) > 180 Then
-							intErrorNo = 4
+							intErrorNo = 5
 							TextBox13.Focus()
 							Exit Function
 						End If
@@ -419,7 +419,7 @@ Partial Public Class Form1
 							Exit Function
 						End If
 						If Val(TextBox15.Text) < -180 Or Val(TextBox15.Text) > 180 Then
-							intErrorNo = 4
+							intErrorNo = 5
 							TextBox15.Focus()
 							Exit Function
 						End If
@@ -443,7 +443,7 @@ Partial Public Class Form1
 							ComboBox8.Focus()
 							Exit Function
 						End If
-					Case CheckBox25.Checked
+					Case CheckBox26.Checked
 						If TextBox8.Text = "" Then
 							intErrorNo = 7
 							TextBox8.Focus()
@@ -456,7 +456,7 @@ Partial Public Class Form1
 							Exit Function
 						End If
 						If Val(TextBox17.Text) < -180 Or Val(TextBox17.Text) > 180 Then
-							intErrorNo = 4
+							intErrorNo = 5
 							TextBox17.Focus()
 							Exit Function
 						End If
@@ -485,7 +485,7 @@ Partial Public Class Form1
 						End If
 					Case CheckBox27.Checked
 						If ComboBox18.SelectedIndex = -1 Then
-							intErrorNo = 1
+							intErrorNo = 2
 							ComboBox18.Focus()
 							Exit Function
 						End If
