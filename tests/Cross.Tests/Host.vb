@@ -19,6 +19,10 @@ Friend Class Host
         If jwcTemp IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "jwc_temp.txt"), jwcTemp)
         If czukei IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "Czukei.dat"), czukei)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cross.dat"), Path.Combine(Folder, "cross.dat"))
+        ' My.Settings is one per process: each test starts from the default fill colours.
+        Cross.My.MySettings.Default.p3color = Drawing.SystemColors.Control
+        Cross.My.MySettings.Default.p4color = Drawing.SystemColors.Control
+        Cross.My.MySettings.Default.p5color = Drawing.SystemColors.Control
         OldFolder = Environment.CurrentDirectory
         Environment.CurrentDirectory = Folder
         Closer.Start()
@@ -68,7 +72,7 @@ Friend Class Host
                     Messages.Add(CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open)))
                     open.Close()
                 Case "DialogForm"
-                    open.AcceptButton.PerformClick()
+                    open.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
             End Select
         Next
     End Sub

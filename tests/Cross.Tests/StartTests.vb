@@ -18,6 +18,16 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub StartWithoutTheHostFileSaysSoAndQuits()
+        Using host As New Host(Nothing)
+            Dim form = host.Start()
+
+            Assert.StartsWith("正常に【 jwc_temp.txt 】が読込出来ません。", Assert.Single(host.Messages))
+            Assert.True(form.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SlashOnEachLineCrossingOfTheSample()
         Using host As New Host(Host.Sample("jwc_temp.txt"))
             Dim form = host.Start()
