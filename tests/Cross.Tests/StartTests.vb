@@ -31,6 +31,7 @@ Public Class StartTests
     Public Sub SlashOnEachLineCrossingOfTheSample()
         Using host As New Host(Host.Sample("jwc_temp.txt"))
             Dim form = host.Start()
+            Assert.False(form.CheckBox9.Enabled)
             form.CheckBox35.Checked = True
             form.CheckBox1.Checked = True
             form.CheckBox28.Checked = True
