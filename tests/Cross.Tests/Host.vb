@@ -34,6 +34,9 @@ Friend Class Host
                                   "hcc 1 2 3 4 5 6 7 8 9 1", "lg0", "ly0", "lc1", "lt1"}.Concat(elements)) & vbLf
     End Function
 
+    ' Two lines that cross at (10, 10).
+    Public Shared ReadOnly Crossing As String = Selection(" 0 0 20 20", " 0 20 20 0")
+
     ' A sample file of stubs/, as the host would write it.
     Public Shared Function Sample(name As String) As String
         Return File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "stubs", name))

@@ -6,7 +6,7 @@ Imports Cross
 Public Class InputCheckTests
 
     Private Shared Function Refused(setup As Action(Of Form1), Optional selection As String = Nothing) As List(Of String)
-        Using host As New Host(If(selection, Host.Selection(" 0 0 20 20", " 0 20 20 0")))
+        Using host As New Host(If(selection, Host.Crossing))
             Dim form = host.Start()
             setup(form)
             Assert.Null(host.Run(form))
@@ -71,7 +71,7 @@ Public Class InputCheckTests
 
     <Fact>
     Public Sub BoxesTakeOnlyNumberKeysAndCheckTheirRanges()
-        Using host As New Host(Host.Selection(" 0 0 20 20", " 0 20 20 0"))
+        Using host As New Host(Host.Crossing)
             Dim form = host.Start()
             Dim onKeyPress = GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim onValidating = GetType(Control).GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance)

@@ -4,10 +4,8 @@ Imports Cross
 ' Jobs 8-15: what each mark writes on the crossing (10, 10) of two lines, or on their end points.
 Public Class MarkTests
 
-    Private Shared ReadOnly Crossing As String = Host.Selection(" 0 0 20 20", " 0 20 20 0")
-
     Private Shared Function Marks(setup As Action(Of Form1), Optional source As String = "CheckBox35") As String()
-        Using host As New Host(Crossing)
+        Using host As New Host(Host.Crossing)
             Dim form = host.Start()
             DirectCast(form.Controls.Find(source, True)(0), CheckBox).Checked = True
             setup(form)

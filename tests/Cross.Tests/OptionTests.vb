@@ -4,11 +4,9 @@ Imports Cross
 ' Jobs 19-22: option switches, fill colours, settings kept in cross.dat, and 中止.
 Public Class OptionTests
 
-    Private Shared ReadOnly Crossing As String = Host.Selection(" 0 0 20 20", " 0 20 20 0")
-
     <Fact>
     Public Sub OptionsSwitchAndClearTheirDependentControls()
-        Using host As New Host(Crossing, "")
+        Using host As New Host(Host.Crossing, "")
             Dim form = host.Start()
             form.CheckBox1.Checked = True
             form.CheckBox10.Checked = True : form.ComboBox1.SelectedIndex = 2
@@ -30,7 +28,7 @@ Public Class OptionTests
 
     <Fact>
     Public Sub FillColourIsPickedAndComesBackAtTheNextStart()
-        Using host As New Host(Crossing)
+        Using host As New Host(Host.Crossing)
             Dim form = host.Start()
             form.CheckBox3.Checked = True
             form.CheckBox48.Checked = True
@@ -44,7 +42,7 @@ Public Class OptionTests
 
     <Fact>
     Public Sub SettingsAreSavedAfterARunAndRestoredAtTheNextStart()
-        Using host As New Host(Crossing)
+        Using host As New Host(Host.Crossing)
             Dim form = host.Start()
             form.CheckBox35.Checked = True
             form.CheckBox1.Checked = True
@@ -65,7 +63,7 @@ Public Class OptionTests
 
     <Fact>
     Public Sub CancelQuitsWithoutWritingAnything()
-        Using host As New Host(Crossing)
+        Using host As New Host(Host.Crossing)
             Dim settings = File.ReadAllText("cross.dat")
             Dim form = host.Start()
             form.CheckBox35.Checked = True

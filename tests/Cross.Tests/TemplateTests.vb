@@ -3,7 +3,7 @@ Public Class TemplateTests
 
     <Fact>
     Public Sub TemplateIsMovedTurnedAndDrawnInTheChosenColourAndType()
-        Using host As New Host(Host.Selection(" 0 0 20 20", " 0 20 20 0"), Host.Sample("Czukei.dat"))
+        Using host As New Host(Host.Crossing, Host.Sample("Czukei.dat"))
             Dim form = host.Start()
             form.CheckBox35.Checked = True
             form.CheckBox9.Checked = True
@@ -25,7 +25,7 @@ Public Class TemplateTests
 
     <Fact>
     Public Sub TemplateKeepsItsOwnAttributesAndWrapsMarkerAngles()
-        Using host As New Host(Host.Selection(" 0 0 20 20", " 0 20 20 0"),
+        Using host As New Host(Host.Crossing,
                                Host.Selection("lc2", "lt3", " 0 0 1 0", "ci 0 0 1 0 90 1 100", "pn6", "pt 0 0 1 -100 2"))
             Dim form = host.Start()
             form.CheckBox35.Checked = True
@@ -40,7 +40,7 @@ Public Class TemplateTests
 
     <Fact>
     Public Sub MissingTemplateAtRunSaysSoAndWritesNothing()
-        Using host As New Host(Host.Selection(" 0 0 20 20", " 0 20 20 0"), Host.Sample("Czukei.dat"))
+        Using host As New Host(Host.Crossing, Host.Sample("Czukei.dat"))
             Dim form = host.Start()
             form.CheckBox35.Checked = True
             form.CheckBox9.Checked = True
