@@ -92,7 +92,7 @@ Partial Public Class Form1
         '入力チェック
 
         If Not (DataCheck()) Then
-            MsgBox(strErrorMessage(intErrorNo), MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, Text)
+            If intErrorNo >= 0 Then MsgBox(strErrorMessage(intErrorNo), MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, Text)
             Exit Sub
         End If
 

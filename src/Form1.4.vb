@@ -77,9 +77,9 @@ Partial Public Class Form1
             If Size_Num >= Len(CStr(Base + Step_Val * lngCount)) Then
                 HenkouText = HenkouText & Microsoft.VisualBasic.Strings.Right(sRep & CStr(Base + Step_Val * lngCount), Size_Num)
             Else
-                ' If the value has more digits than the base text, the zero string and the value
-                ' are both appended in full. For example, base "01" and value 123 give "00123".
-                HenkouText = HenkouText & sRep & CStr(Base + Step_Val * lngCount)
+                ' A value with more digits than the base text is appended in full. For example,
+                ' base "01" and value 123 give "123".
+                HenkouText = HenkouText & CStr(Base + Step_Val * lngCount)
             End If
         End If
 
@@ -559,7 +559,7 @@ Partial Public Class Form1
         ' radius.
         If dblTouraji >= -0.00001 AndAlso dblTouraji <= 0.00001 Then
             '交点が直線上にあるかどうかを判断
-            If JudgePointInSector(pntTouraji.dblX, pntTouraji.dblY, Circle.dblX1, Circle.dblY1, Circle.dblS_kaku, Circle.dblE_kaku) = True Then
+            If JudgePointInSector(pntTouraji.dblX, pntTouraji.dblY, Circle.dblX1, Circle.dblY1, Circle.dblS_kaku, Circle.dblS_kaku + Circle.dblE_kaku) = True Then
                 '交点として設定
                 dblCrossX.Add(pntTouraji.dblX)
                 dblCrossY.Add(pntTouraji.dblY)
@@ -577,74 +577,29 @@ Partial Public Class Form1
             '中点に水平距離を引いて水平距離の始点の座標を求める
             pntReturnPnt.dblX = pntTouraji.dblX - dblKyori * Math.Cos(dblDistance)
             pntReturnPnt.dblY = pntTouraji.dblY - dblKyori * Math.Sin(dblDistance)
-            ' For a full circle, a candidate is kept only if it lies inside the segment's x and y
-            ' ranges. For an arc, only the angular test is used.
-            If Circle.bytZenenFlag = 1 Then
-                Dim c1x As Double = pntReturnPnt.dblX
-                If (c1x >= Line.dblX1 AndAlso c1x <= Line.dblX2) Then
-                ElseIf (c1x >= Line.dblX2 AndAlso c1x <= Line.dblX1) Then
-                Else
-                    ' A miss in x or y skips the Add and goes on to the second candidate.
-                    GoTo no1
-                End If
-                Dim c1y As Double = pntReturnPnt.dblY
-                If (c1y >= Line.dblY1 AndAlso c1y <= Line.dblY2) Then
-                ElseIf (c1y >= Line.dblY2 AndAlso c1y <= Line.dblY1) Then
-                Else
-                    GoTo no0
-                End If
+            ' A candidate is kept only if it lies on the circle or arc (JudgePointOnEllipse passes
+            ' any point of a full circle) and on the segment (JudgePointInRect, within 1e-5).
+            If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle) AndAlso _
+                JudgePointInRect(pntReturnPnt.dblX, pntReturnPnt.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
                 '線と円の交点になるかを求める
                 '交点として設定
                 dblCrossX.Add(pntReturnPnt.dblX)
                 dblCrossY.Add(pntReturnPnt.dblY)
                 '交点カウントを加算
                 lngCrossCount = lngCrossCount + 1
-no0:
-            Else
-                If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle) Then
-                    '線上になる場合は交点とする
-                    '交点として設定
-                    dblCrossX.Add(pntReturnPnt.dblX)
-                    dblCrossY.Add(pntReturnPnt.dblY)
-                    '交点カウントを加算
-                    lngCrossCount = lngCrossCount + 1
-                End If
             End If
-no1:
             '中点に水平距離を加えて水平距離の端点の座標を求める
             pntReturnPnt.dblX = pntTouraji.dblX + dblKyori * Math.Cos(dblDistance)
             pntReturnPnt.dblY = pntTouraji.dblY + dblKyori * Math.Sin(dblDistance)
-            If Circle.bytZenenFlag = 1 Then
-                Dim c2x As Double = pntReturnPnt.dblX
-                If (c2x >= Line.dblX1 AndAlso c2x <= Line.dblX2) Then
-                ElseIf (c2x >= Line.dblX2 AndAlso c2x <= Line.dblX1) Then
-                Else
-                    GoTo no3
-                End If
-                Dim c2y As Double = pntReturnPnt.dblY
-                If (c2y >= Line.dblY1 AndAlso c2y <= Line.dblY2) Then
-                ElseIf (c2y >= Line.dblY2 AndAlso c2y <= Line.dblY1) Then
-                Else
-                    GoTo no2
-                End If
+            If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle) AndAlso _
+                JudgePointInRect(pntReturnPnt.dblX, pntReturnPnt.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
                 '線と円の交点になるかを求める
                 '交点として設定
                 dblCrossX.Add(pntReturnPnt.dblX)
                 dblCrossY.Add(pntReturnPnt.dblY)
                 '交点カウントを加算
                 lngCrossCount = lngCrossCount + 1
-no2:
-            Else
-                If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle) Then
-                    '線上になる場合は交点とする
-                    '交点として設定
-                    dblCrossX.Add(pntReturnPnt.dblX)
-                    dblCrossY.Add(pntReturnPnt.dblY)
-                    '交点カウントを加算
-                    lngCrossCount = lngCrossCount + 1
-                End If
             End If
-no3:
         End If
     End Sub
 
@@ -680,7 +635,7 @@ no3:
 
             '交点が円弧上にあるかどうかを判断
             If JudgePointInSector(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle_1.dblX1, Circle_1.dblY1, _
-                Circle_1.dblS_kaku, Circle_1.dblE_kaku) = True Then
+                Circle_1.dblS_kaku, Circle_1.dblS_kaku + Circle_1.dblE_kaku) = True Then
                 dblCrossX.Add(pntReturnPnt.dblX)
                 dblCrossY.Add(pntReturnPnt.dblY)
                 '交点カウントを加算
@@ -688,6 +643,8 @@ no3:
             End If
         ElseIf dblTouraji > 0.00001 Then
             '処理なし
+        ElseIf dblDistance < Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei) OrElse dblDistance = 0 Then
+            '一方の円が他方の内側にある（同心円を含む）場合、交点なし
         ElseIf dblTouraji < 0.00001 Then
 
             '内接する場合

@@ -492,9 +492,11 @@ Partial Public Class Form1
 				End Select
 		End Select
 		
+		' The element checks below show their own message, so -1 tells the caller to show no
+		' other.
+		intErrorNo = -1
 		If CheckBox41.Checked = True Then
-			' These element checks treat UBound 0 as no elements and 1 as a single element. They
-			' show their own message and leave intErrorNo unchanged.
+			' These element checks treat UBound 0 as no elements and 1 as a single element.
 			If VB.UBound(CL.JwcTempData.SudtSen) <= 0 Then
 				MsgBox("直線がありません。", MsgBoxStyle.Critical, Me.Text)
 				Return False

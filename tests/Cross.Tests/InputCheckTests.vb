@@ -58,15 +58,18 @@ Public Class InputCheckTests
     End Sub
 
     <Fact>
-    Public Sub TooFewElementsForTheSource()
-        Dim messages = Refused(Sub(f)
-                                   f.CheckBox35.Checked = True : f.CheckBox7.Checked = True
-                               End Sub, Host.Selection(" 0 0 20 20", "ci 0 0 5"))
-        Assert.Equal("直線の交点を構成する要素がありません。", messages(0))
-        messages = Refused(Sub(f)
-                               f.CheckBox36.Checked = True : f.CheckBox7.Checked = True
-                           End Sub, Host.Selection(" 0 0 20 20", "ci 0 0 5"))
-        Assert.Equal("円、円弧と円、円弧の交点を構成する要素がありません。", messages(0))
+    Public Sub TooFewElementsForTheSourceGiveOnlyTheirOwnMessage()
+        Dim tooFew = Function(source As String, selection As String)
+                         Return Refused(Sub(f)
+                                            DirectCast(f.Controls.Find(source, True)(0), CheckBox).Checked = True
+                                            f.CheckBox1.Checked = True : f.CheckBox28.Checked = True : f.TextBox1.Text = "2"
+                                        End Sub, Host.Selection(selection))
+                     End Function
+        Assert.Equal({"直線がありません。"}, tooFew("CheckBox41", "ci 0 0 5"))
+        Assert.Equal({"直線の交点を構成する要素がありません。"}, tooFew("CheckBox35", " 0 0 20 20"))
+        Assert.Equal({"円、円弧がありません。"}, tooFew("CheckBox43", " 0 0 20 20"))
+        Assert.Equal({"直線と円、円弧の交点を構成する要素がありません。"}, tooFew("CheckBox34", " 0 0 20 20"))
+        Assert.Equal({"円、円弧と円、円弧の交点を構成する要素がありません。"}, tooFew("CheckBox36", "ci 0 0 5"))
     End Sub
 
     <Fact>

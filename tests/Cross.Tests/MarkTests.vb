@@ -123,4 +123,14 @@ Public Class MarkTests
                          End Sub, "CheckBox41")
         Assert.Equal({"cn2", "ch 0 0 12 0 ""サ001", "ch 20 20 12 0 ""サ006", "ch 0 20 12 0 ""サ011", "ch 20 0 12 0 ""サ016"}, temp)
     End Sub
+
+    <Fact>
+    Public Sub SerialNumbersWiderThanTheStartTextGetNoZeros()
+        Dim temp = Marks(Sub(f)
+                             f.CheckBox8.Checked = True
+                             f.CheckBox17.Checked = True : f.ComboBox8.SelectedIndex = 1
+                             f.CheckBox53.Checked = True : f.TextBox19.Text = "8" : f.TextBox7.Text = "1"
+                         End Sub, "CheckBox41")
+        Assert.Equal({"""8", """9", """10", """11"}, temp.Skip(1).Select(Function(l) l.Substring(l.IndexOf(""""c))))
+    End Sub
 End Class

@@ -32,6 +32,33 @@ Public Class PointSourceTests
     End Sub
 
     <Fact>
+    Public Sub LineStoppingShortOfAnArcGetsNoPoint()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection(" 40 5 50 5", "ci 60 5 3 90 270 1 0", " 30 -5 30 5", "ci 30 0 3 30 150 1 0"), messages, "CheckBox34")
+
+        Assert.Equal({"pt 30 3"}, temp)
+        Assert.Equal({"【 1 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub TangentPointOutsideTheArcIsNotMarked()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection(" -10 -5 20 -5", "ci 0 0 5 90 180 1 0", "ci 10 0 5"), messages, "CheckBox34", "CheckBox36")
+
+        Assert.Equal({"pt 10 -5"}, temp)
+        Assert.Equal({"【 1 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub CircleInsideAnotherGivesNoPoint()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection("ci 0 0 5", "ci 8 0 5", "ci 0 0 2", "ci 100 0 5", "ci 101 0 1"), messages, "CheckBox36")
+
+        Assert.Equal({"pt 4 3", "pt 4 -3"}, temp)
+        Assert.Equal({"【 2 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
     Public Sub CircleCrossesArcWithinItsRange()
         Dim messages As List(Of String) = Nothing
         Dim temp = Points(Host.Selection("ci 0 0 5", "ci 8 0 5 90 180 1 0", "ci 100 100 1"), messages, "CheckBox36")
