@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Reflection
 Imports Cross
 
 ' Jobs 19-22: option switches, fill colours, settings kept in cross.dat, and 中止.
@@ -36,6 +37,9 @@ Public Class OptionTests
             form.Button3.PerformClick()
 
             Assert.Equal(Color.Red.ToArgb(), form.PictureBox3.BackColor.ToArgb())
+            ' As the program's exit saves them, then as a new start loads them.
+            GetType(Cross.My.MySettings).GetMethod("AutoSaveSettings", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {Nothing, EventArgs.Empty})
+            Cross.My.MySettings.Default.Reload()
             Assert.Equal(Color.Red.ToArgb(), host.Start().PictureBox3.BackColor.ToArgb())
         End Using
     End Sub

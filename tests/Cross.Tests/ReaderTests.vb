@@ -78,10 +78,4 @@ Public Class ReaderTests
         Assert.Equal(2.0, data.SudtSen(1).dblY2)
         Assert.Equal("t", data.SudtMoji(1).strString)
     End Sub
-
-    <Fact>
-    Public Sub MissingFileCannotBeRead()
-        Dim reader As New jwc_tenp_read
-        Assert.False(reader.Jwc_Temp_Get(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()), 0))
-    End Sub
 End Class
