@@ -19,11 +19,10 @@ Friend Class Host
         If jwcTemp IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "jwc_temp.txt"), jwcTemp)
         If czukei IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "Czukei.dat"), czukei)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cross.dat"), Path.Combine(Folder, "cross.dat"))
-        ' My.Settings is one per process: each test starts from the default fill colours, saved.
+        ' My.Settings is one per process: each test starts from the default fill colours.
         Cross.My.MySettings.Default.p3color = Drawing.SystemColors.Control
         Cross.My.MySettings.Default.p4color = Drawing.SystemColors.Control
         Cross.My.MySettings.Default.p5color = Drawing.SystemColors.Control
-        Cross.My.MySettings.Default.Save()
         OldFolder = Environment.CurrentDirectory
         Environment.CurrentDirectory = Folder
         Closer.Start()

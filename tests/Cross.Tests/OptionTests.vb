@@ -30,6 +30,8 @@ Public Class OptionTests
     <Fact>
     Public Sub FillColourIsPickedAndComesBackAtTheNextStart()
         Using host As New Host(Host.Crossing)
+            ' The default colours saved first, so that no colour saved by an earlier run comes back.
+            Cross.My.MySettings.Default.Save()
             Dim form = host.Start()
             form.CheckBox3.Checked = True
             form.CheckBox48.Checked = True
