@@ -558,8 +558,9 @@ Partial Public Class Form1
         ' The line counts as tangent when the foot of the perpendicular is within 1e-5 of the
         ' radius.
         If dblTouraji >= -0.00001 AndAlso dblTouraji <= 0.00001 Then
-            '交点が直線上にあるかどうかを判断
-            If JudgePointInSector(pntTouraji.dblX, pntTouraji.dblY, Circle.dblX1, Circle.dblY1, Circle.dblS_kaku, Circle.dblS_kaku + Circle.dblE_kaku) = True Then
+            '交点が円弧上と直線上にあるかどうかを判断
+            If JudgePointOnEllipse(pntTouraji.dblX, pntTouraji.dblY, Circle) AndAlso _
+                JudgePointInRect(pntTouraji.dblX, pntTouraji.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
                 '交点として設定
                 dblCrossX.Add(pntTouraji.dblX)
                 dblCrossY.Add(pntTouraji.dblY)
@@ -628,14 +629,21 @@ Partial Public Class Form1
 
         '2円中心間距離と2円半径の長さと比べて外接する場合
         dblTouraji = dblDistance - (Circle_1.dblHankei + Circle_2.dblHankei)
-        '内接する場合の判断を行う
+        ' Circles touching from inside (centres more than 1e-5 apart, at a distance within 1e-5 of
+        ' the radius difference) touch too. When the first circle is the smaller, the point lies
+        ' opposite the second's centre.
+        If dblDistance > 0.00001 AndAlso Math.Abs(dblDistance - Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei)) <= 0.00001 Then
+            dblTouraji = 0
+            If Circle_1.dblHankei < Circle_2.dblHankei Then dblLengthAngle = dblLengthAngle + Math.PI
+        End If
+        '外接または内接する場合の判断を行う
         If (dblTouraji >= -0.00001 AndAlso dblTouraji <= 0.00001) Then
             pntReturnPnt.dblX = Circle_1.dblX1 + Circle_1.dblHankei * Math.Cos(dblLengthAngle)
             pntReturnPnt.dblY = Circle_1.dblY1 + Circle_1.dblHankei * Math.Sin(dblLengthAngle)
 
-            '交点が円弧上にあるかどうかを判断
-            If JudgePointInSector(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle_1.dblX1, Circle_1.dblY1, _
-                Circle_1.dblS_kaku, Circle_1.dblS_kaku + Circle_1.dblE_kaku) = True Then
+            '交点が2つの円弧上にあるかどうかを判断
+            If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle_1) AndAlso _
+                JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle_2) Then
                 dblCrossX.Add(pntReturnPnt.dblX)
                 dblCrossY.Add(pntReturnPnt.dblY)
                 '交点カウントを加算
@@ -720,16 +728,21 @@ Partial Public Class Form1
         ' Int floors, so negative angles also fold into [0, 2π). For example, -1 becomes 5.283.
         dblSp = dblSp - Int(dblSp / 6.28318530717958) * 6.28318530717958
         dblEp = dblEp - Int(dblEp / 6.28318530717958) * 6.28318530717958
+        ' A Single cannot hold 2π: an end at 360° may round to just below it, while a point at 0
+        ' moved one turn on (below) rounds to just above. So an end within 1e-5 of 2π is set to 2π.
+        If 6.28318530717958 - dblEp < 0.00001 Then dblEp = 6.28318530717958
 
         ' Here the range wraps past 0. For example, dblSp 5.5 and dblEp 0.5 become 5.5 to 6.783,
         ' and a point at 0.2 is moved to 6.483 so it falls inside.
         If dblSp > dblEp Then
             '　　開始と終わりが0から2PI間になる場合
             dblEp = dblEp + 6.28318530717958
-            '　　　点が0から2PI間にある場合
-            If dblSp > dblPointP Then
-                dblPointP = dblPointP + 6.28318530717958
-            End If
+        End If
+        '　　　点が0から2PI間にある場合
+        ' A point below the start is also moved when the range does not wrap, so that a point at
+        ' 0 meets a range that ends at 2π (360°).
+        If dblSp > dblPointP Then
+            dblPointP = dblPointP + 6.28318530717958
         End If
         ' Both ends are inclusive.
         If dblSp > dblPointP Then GoTo No_Exit

@@ -59,6 +59,43 @@ Public Class PointSourceTests
     End Sub
 
     <Fact>
+    Public Sub LineWhoseExtensionTouchesACircleGetsNoPoint()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection(" 20 5 30 5", " -10 -5 10 -5", "ci 0 0 5"), messages, "CheckBox34")
+
+        Assert.Equal({"pt 0 -5"}, temp)
+        Assert.Equal({"【 1 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub ArcEndingAt360KeepsItsEndsAndNothingElse()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection(" -10 5 10 5", " 0 0 10 0", " 0 -10 0 0", " 20 0 30 0", "ci 0 0 5 270 360 1 0", "ci 20 0 5 160 360 1 0"),
+                          messages, "CheckBox34")
+
+        Assert.Equal({"pt 5 0", "pt 0 -5", "pt 25 0"}, temp)
+        Assert.Equal({"【 3 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub CircleTouchingAnArcsCircleOffTheArcGetsNoPoint()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection("ci 0 0 5", "ci 10 0 5 0 90 1 0", "ci 30 0 5", "ci 40 0 5 90 270 1 0"), messages, "CheckBox36")
+
+        Assert.Equal({"pt 35 0"}, temp)
+        Assert.Equal({"【 1 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub CirclesTouchingFromInsideGiveOnePointEach()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection("ci 0 0 1", "ci 0.3 0 0.7", "ci 20 0 5", "ci 22 0 3"), messages, "CheckBox36")
+
+        Assert.Equal({"pt 1 0", "pt 25 0"}, temp)
+        Assert.Equal({"【 2 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
     Public Sub CircleCrossesArcWithinItsRange()
         Dim messages As List(Of String) = Nothing
         Dim temp = Points(Host.Selection("ci 0 0 5", "ci 8 0 5 90 180 1 0", "ci 100 100 1"), messages, "CheckBox36")
