@@ -170,9 +170,9 @@ Partial Public Class Form1
             If CheckBox36.Checked = True Then
                 For lngI = 1 To UBound(.JwcTempData.SudtEnko)
                     For lngJ = lngI + 1 To UBound(.JwcTempData.SudtEnko)
-                        ' Only the first element of each pair is tested for dblHenpei 1; any other
-                        ' value sets blnEnkoCross instead.
-                        If .JwcTempData.SudtEnko(lngI).dblHenpei = 1.0# Then
+                        ' Both elements of each pair must have dblHenpei 1; any other value sets
+                        ' blnEnkoCross instead.
+                        If .JwcTempData.SudtEnko(lngI).dblHenpei = 1.0# AndAlso .JwcTempData.SudtEnko(lngJ).dblHenpei = 1.0# Then
                             Cross_Circle_to_Circle(.JwcTempData.SudtEnko(lngI), .JwcTempData.SudtEnko(lngJ))
                         Else
                             blnEnkoCross = True

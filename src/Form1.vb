@@ -196,7 +196,6 @@ Partial Public Class Form1
         Else
             CheckBox18.Enabled = False
             CheckBox27.Enabled = False
-            CheckBox44.Enabled = False
 
         End If
     End Sub
@@ -645,7 +644,8 @@ Partial Public Class Form1
 
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click, Button4.Click, Button5.Click
 
-        ColorDialog1.ShowDialog()
+        ' A cancelled dialog leaves the colour as it was.
+        If ColorDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         Select Case DirectCast(sender, Button).Name
 
@@ -710,7 +710,7 @@ Partial Public Class Form1
     Private Function ChangeGtoUdt_Circle(ByVal En As jwc_tenp_read.P_Enko) As jwc_tenp_read.P_Enko
 
         '扇形角度の処理
-        If (En.dblE_kaku - En.dblS_kaku) > 0 Then
+        If (En.dblE_kaku - En.dblS_kaku) >= 0 Then
             En.dblE_kaku = En.dblE_kaku - En.dblS_kaku
 
         ElseIf (En.dblE_kaku - En.dblS_kaku) < 0 Then

@@ -406,7 +406,7 @@ Module JwwDataGlobal
             strUDColorName(14) = "lavender"                               '64
             strUDColorName(15) = "lightgray"                        '64
             strUDColorName(16) = "darkgray"                             '64
-            For i = 0 To 256
+            For i = 17 To 256
                 strUDColorName(i) = ""                                '16896
             Next
             For i = 100 To 356

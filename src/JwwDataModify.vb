@@ -357,6 +357,8 @@ Module JwwDataModify
         If udtEllipse.dblHenpeiritsu = 0 Then
         ''変平率が０の場合、点を１個作成
             ReDim udtPoints(0)
+            udtPoints(0).dblX = dblStartX
+            udtPoints(0).dblY = dblStartY
             GetEllipsePoints = udtPoints
             Exit Function
         End If
@@ -766,38 +768,38 @@ ErrorHandler:
         
         ''各種データの解決
         ''線分
-        For intI = 1 To UBound(udtDataSet.udtLineData)
-            ModifyDataSet.udtLineData(intI) = JwwDataModify.ModifyLine(udtDataSet.udtLineData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
+        For intI = 1 To UBound(ModifyDataSet.udtLineData)
+            ModifyDataSet.udtLineData(intI) = JwwDataModify.ModifyLine(ModifyDataSet.udtLineData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
         Next
         
         ''円、弧
-        For intI = 1 To UBound(udtDataSet.udtCircleData)
-            ModifyDataSet.udtCircleData(intI) = JwwDataModify.ModifyCircle(udtDataSet.udtCircleData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
+        For intI = 1 To UBound(ModifyDataSet.udtCircleData)
+            ModifyDataSet.udtCircleData(intI) = JwwDataModify.ModifyCircle(ModifyDataSet.udtCircleData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
         Next
         
         ''点
-        For intI = 1 To UBound(udtDataSet.udtDotData)
-            ModifyDataSet.udtDotData(intI) = JwwDataModify.ModifyDot(udtDataSet.udtDotData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
+        For intI = 1 To UBound(ModifyDataSet.udtDotData)
+            ModifyDataSet.udtDotData(intI) = JwwDataModify.ModifyDot(ModifyDataSet.udtDotData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
         Next
         
         ''文字
-        For intI = 1 To UBound(udtDataSet.udtTextData)
-            ModifyDataSet.udtTextData(intI) = JwwDataModify.ModifyText(udtDataSet.udtTextData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
+        For intI = 1 To UBound(ModifyDataSet.udtTextData)
+            ModifyDataSet.udtTextData(intI) = JwwDataModify.ModifyText(ModifyDataSet.udtTextData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
         Next
         
         ''ソリッド
-        For intI = 1 To UBound(udtDataSet.udtSolidData)
-            ModifyDataSet.udtSolidData(intI) = JwwDataModify.ModifySolid(udtDataSet.udtSolidData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
+        For intI = 1 To UBound(ModifyDataSet.udtSolidData)
+            ModifyDataSet.udtSolidData(intI) = JwwDataModify.ModifySolid(ModifyDataSet.udtSolidData(intI), dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle)
         Next
         
         ''寸法
-        For intI = 1 To UBound(udtDataSet.udtMeasureData)
-            If udtDataSet.udtMeasureData(intI).shtSxfMode = 0 Then
+        For intI = 1 To UBound(ModifyDataSet.udtMeasureData)
+            If ModifyDataSet.udtMeasureData(intI).shtSxfMode = 0 Then
                 blnChangeValue = True
             Else
                 blnChangeValue = False
             End If
-            ModifyDataSet.udtMeasureData(intI) = JwwDataModify.ModifyMeasure(udtDataSet.udtMeasureData(intI), udtJwwData.udtHeader, dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle, blnChangeValue)
+            ModifyDataSet.udtMeasureData(intI) = JwwDataModify.ModifyMeasure(ModifyDataSet.udtMeasureData(intI), udtJwwData.udtHeader, dblOriginX, dblOriginY, dblOffsetX, dblOffsetY, dblScaleX, dblScaleY, dblAngle, blnChangeValue)
         Next
     End Function
     
@@ -1828,7 +1830,7 @@ ErrorHandler:
                 dblScale = udtHeader.dblScale(udtText.udtAttribute.shtGLayer) / udtHeader.dblPrtBairitsu
         End Select
         
-        If udtHeader.dblScale(udtText.udtAttribute.shtGLayer) >= 1 Then
+        If dblScale >= 1 Then
         ''１以上
             strTemp = Format(dblScale, "0.##")
             strTemp = strTemp.Replace(".00", "")
@@ -1876,8 +1878,9 @@ ErrorHandler:
         udtDrawData.udtDataSet = JwwDataGlobal.CopyDataSet(udtJwwData.udtDrawData.udtDataSet)
         udtDrawData.udtDataSet = JwwDataModify.ConvertDataSetReplaceText(udtJwwData, udtDrawData.udtDataSet)
         
+        udtDrawData.udtListData = udtJwwData.udtDrawData.udtListData.Clone()
         For intI = 1 To UBound(udtDrawData.udtListData)
-            udtDrawData.udtListData(intI).udtDataSet = JwwDataModify.ConvertDataSetReplaceText(udtJwwData, udtDrawData.udtListData(intI).udtDataSet)
+            udtDrawData.udtListData(intI).udtDataSet = JwwDataModify.ConvertDataSetReplaceText(udtJwwData, JwwDataGlobal.CopyDataSet(udtDrawData.udtListData(intI).udtDataSet))
         Next
         
         ConvertReplaceText = udtDrawData

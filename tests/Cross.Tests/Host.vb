@@ -10,6 +10,8 @@ Friend Class Host
 
     Public ReadOnly Folder As String
     Public ReadOnly Messages As New List(Of String)
+    ' The button that closes a colour dialog.
+    Public DialogButton As String = "OK"
     Private ReadOnly OldFolder As String
     Private WithEvents Closer As New Timer With {.Interval = 50}
 
@@ -75,7 +77,7 @@ Friend Class Host
                     Messages.Add(CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open)))
                     open.Close()
                 Case "DialogForm"
-                    open.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                    open.Controls.OfType(Of Button)().First(Function(b) b.Text = DialogButton).PerformClick()
             End Select
         Next
     End Sub

@@ -37,6 +37,10 @@ Public Class OptionTests
             form.CheckBox48.Checked = True
             form.ColorDialog1.Color = Color.Red
             form.Button3.PerformClick()
+            ' A colour chosen and then cancelled is not taken.
+            form.ColorDialog1.Color = Color.Blue
+            host.DialogButton = "Cancel"
+            form.Button3.PerformClick()
 
             Assert.Equal(Color.Red.ToArgb(), form.PictureBox3.BackColor.ToArgb())
             ' As the program's exit saves them, then as a new start loads them.

@@ -105,6 +105,16 @@ Public Class PointSourceTests
     End Sub
 
     <Fact>
+    Public Sub CircleIsNotCrossedWithALaterEllipse()
+        Dim messages As List(Of String) = Nothing
+        Dim temp = Points(Host.Selection("ci 0 0 5", "ci 0 8 5", "ci 8 0 5 90 270 0.5 0"), messages, "CheckBox36")
+
+        Assert.Equal({"pt -3 4", "pt 3 4"}, temp)
+        Assert.Equal({"選択された要素の中に楕円、楕円個が含まれています。" & vbCrLf & "これらの要素と、他の要素の交点計算を行いませんでした。" & vbCrLf &
+                      "【 2 】 の交点 を処理しました。"}, messages)
+    End Sub
+
+    <Fact>
     Public Sub EndPointsOfLinesArcsAndDimensionLines()
         Dim messages As List(Of String) = Nothing
         Dim temp = Points(Host.Selection(" 0 0 10 0", "ci 0 0 5 0 90 1 0", "ci 0 0 9", "msg", " 0 -5 10 -5", "cs 4 -4 2 0 ""10", "#"),
