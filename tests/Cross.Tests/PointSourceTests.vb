@@ -1,6 +1,9 @@
 ' Jobs 2-7 and 17: where the points come from, marked with 点 (pt x y), and the result message.
 Public Class PointSourceTests
 
+    ' The head of the result message when an ellipse was left out of the crossings.
+    Private Const EllipseWarning As String = "選択された要素の中に楕円、楕円個が含まれています。" & vbCrLf & "これらの要素と、他の要素の交点計算を行いませんでした。" & vbCrLf
+
     Private Shared Function Points(selection As String, ByRef messages As List(Of String), ParamArray sources() As String) As String()
         Using host As New Host(selection)
             Dim form = host.Start()
@@ -110,8 +113,7 @@ Public Class PointSourceTests
         Dim temp = Points(Host.Selection("ci 0 0 5", "ci 0 8 5", "ci 8 0 5 90 270 0.5 0"), messages, "CheckBox36")
 
         Assert.Equal({"pt -3 4", "pt 3 4"}, temp)
-        Assert.Equal({"選択された要素の中に楕円、楕円個が含まれています。" & vbCrLf & "これらの要素と、他の要素の交点計算を行いませんでした。" & vbCrLf &
-                      "【 2 】 の交点 を処理しました。"}, messages)
+        Assert.Equal({EllipseWarning & "【 2 】 の交点 を処理しました。"}, messages)
     End Sub
 
     <Fact>
@@ -130,7 +132,6 @@ Public Class PointSourceTests
         Dim temp = Points(Host.Selection(" -10 0 10 0", "ci 0 0 5", "ci 0 0 3 0 360 0.5 0"), messages, "CheckBox34", "CheckBox41")
 
         Assert.Equal({"pt -5 0", "pt 5 0", "pt -10 0", "pt 10 0"}, temp)
-        Assert.Equal({"選択された要素の中に楕円、楕円個が含まれています。" & vbCrLf & "これらの要素と、他の要素の交点計算を行いませんでした。" & vbCrLf &
-                      "【 2 】 の交点【 2 】 の端点 を処理しました。"}, messages)
+        Assert.Equal({EllipseWarning & "【 2 】 の交点【 2 】 の端点 を処理しました。"}, messages)
     End Sub
 End Class
