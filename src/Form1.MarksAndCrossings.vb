@@ -93,11 +93,11 @@ Partial Public Class Form1
             .Append(" ")
             .Append(CStr(dblY1))
             .Append(" ")
-            ' 0.017453292519943278 is π/180, which turns degrees into radians. Width and height
+            ' RAD_CHANGE is π/180, which turns degrees into radians. Width and height
             ' together give the text direction: width 10 at 30° writes 8.66 and 5.
-            .Append(CStr(dblMojiW * System.Math.Cos(dblTanni * 0.017453292519943278)))  'X方向サイズ.
+            .Append(CStr(dblMojiW * System.Math.Cos(dblTanni * RAD_CHANGE)))  'X方向サイズ.
             .Append(" ")
-            .Append(CStr(dblMojiW * System.Math.Sin(dblTanni * 0.017453292519943278)))  'Ｙ方向サイズ.
+            .Append(CStr(dblMojiW * System.Math.Sin(dblTanni * RAD_CHANGE)))  'Ｙ方向サイズ.
             .Append(" ")
             .Append(Chr(34))
             .Append(HenkouText)
@@ -557,7 +557,7 @@ Partial Public Class Form1
 
         ' The line counts as tangent when the foot of the perpendicular is within 1e-5 of the
         ' radius.
-        If dblTouraji >= -0.00001 AndAlso dblTouraji <= 0.00001 Then
+        If dblTouraji >= -ZERO AndAlso dblTouraji <= ZERO Then
             '交点が円弧上と直線上にあるかどうかを判断
             If JudgePointOnEllipse(pntTouraji.dblX, pntTouraji.dblY, Circle) AndAlso _
                 JudgePointInRect(pntTouraji.dblX, pntTouraji.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
@@ -632,12 +632,12 @@ Partial Public Class Form1
         ' Circles touching from inside (centres more than 1e-5 apart, at a distance within 1e-5 of
         ' the radius difference) touch too. When the first circle is the smaller, the point lies
         ' opposite the second's centre.
-        If dblDistance > 0.00001 AndAlso Math.Abs(dblDistance - Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei)) <= 0.00001 Then
+        If dblDistance > ZERO AndAlso Math.Abs(dblDistance - Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei)) <= ZERO Then
             dblTouraji = 0
             If Circle_1.dblHankei < Circle_2.dblHankei Then dblLengthAngle = dblLengthAngle + Math.PI
         End If
         '外接または内接する場合の判断を行う
-        If (dblTouraji >= -0.00001 AndAlso dblTouraji <= 0.00001) Then
+        If (dblTouraji >= -ZERO AndAlso dblTouraji <= ZERO) Then
             pntReturnPnt.dblX = Circle_1.dblX1 + Circle_1.dblHankei * Math.Cos(dblLengthAngle)
             pntReturnPnt.dblY = Circle_1.dblY1 + Circle_1.dblHankei * Math.Sin(dblLengthAngle)
 
@@ -649,11 +649,11 @@ Partial Public Class Form1
                 '交点カウントを加算
                 lngCrossCount = lngCrossCount + 1
             End If
-        ElseIf dblTouraji > 0.00001 Then
+        ElseIf dblTouraji > ZERO Then
             '処理なし
         ElseIf dblDistance < Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei) OrElse dblDistance = 0 Then
             '一方の円が他方の内側にある（同心円を含む）場合、交点なし
-        ElseIf dblTouraji < 0.00001 Then
+        ElseIf dblTouraji < ZERO Then
 
             '内接する場合
             '線の角度を求める
@@ -726,23 +726,23 @@ Partial Public Class Form1
         End If
 
         ' Int floors, so negative angles also fold into [0, 2π). For example, -1 becomes 5.283.
-        dblSp = dblSp - Int(dblSp / 6.28318530717958) * 6.28318530717958
-        dblEp = dblEp - Int(dblEp / 6.28318530717958) * 6.28318530717958
+        dblSp = dblSp - Int(dblSp / PAI2) * PAI2
+        dblEp = dblEp - Int(dblEp / PAI2) * PAI2
         ' A Single cannot hold 2π: an end at 360° may round to just below it, while a point at 0
         ' moved one turn on (below) rounds to just above. So an end within 1e-5 of 2π is set to 2π.
-        If 6.28318530717958 - dblEp < 0.00001 Then dblEp = 6.28318530717958
+        If PAI2 - dblEp < ZERO Then dblEp = PAI2
 
         ' Here the range wraps past 0. For example, dblSp 5.5 and dblEp 0.5 become 5.5 to 6.783,
         ' and a point at 0.2 is moved to 6.483 so it falls inside.
         If dblSp > dblEp Then
             '　　開始と終わりが0から2PI間になる場合
-            dblEp = dblEp + 6.28318530717958
+            dblEp = dblEp + PAI2
         End If
         '　　　点が0から2PI間にある場合
         ' A point below the start is also moved when the range does not wrap, so that a point at
         ' 0 meets a range that ends at 2π (360°).
         If dblSp > dblPointP Then
-            dblPointP = dblPointP + 6.28318530717958
+            dblPointP = dblPointP + PAI2
         End If
         ' Both ends are inclusive.
         If dblSp > dblPointP Then GoTo No_Exit

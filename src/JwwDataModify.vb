@@ -35,7 +35,7 @@ Module JwwDataModify
             .dblEnkoKaku = udtSolid.dbl3X
                 
             ''全円の場合全円フラグセット
-            If System.Math.Abs(System.Math.Abs(.dblEnkoKaku) - 6.28318530717958) <= 1E-05 Then .intZenEnFlg = 1
+            If System.Math.Abs(System.Math.Abs(.dblEnkoKaku) - PAI2) <= ZERO Then .intZenEnFlg = 1
 
             ''円データセットに追加
             AddCircleData(CircleSolidToDataSet, udtEnko)
@@ -209,8 +209,8 @@ Module JwwDataModify
                 With udtEnko
                     .dblStartX = dblStartX + 1.75
                     .dblStartY = dblStartY
-                    .dblKaishiKaku = 1.570796326794895
-                    .dblEnkoKaku = 1.570796326794895
+                    .dblKaishiKaku = PAI0R5
+                    .dblEnkoKaku = PAI0R5
                     .dblHankei = 1.75
                     .intZenEnFlg = 0
                     .dblHenpeiritsu = 1
@@ -328,7 +328,7 @@ Module JwwDataModify
         Dim udtPoints() As JwwDataGlobal.Point
         
         dblKaishiKaku = 0
-        dblStopKaku = 6.28318530717958
+        dblStopKaku = PAI2
         dblStartX = udtEllipse.dblStartX
         dblStartY = udtEllipse.dblStartY
         dblHankei = udtEllipse.dblHankei
@@ -345,13 +345,13 @@ Module JwwDataModify
             
             ''開始角、終了角が０より小さい時、２πを足し
             ''６．２８以上の時は２πを引く
-            dblKaishiKaku = dblKaishiKaku - Int(dblKaishiKaku / 6.28318530717958) * 6.28318530717958
-            dblStopKaku = dblStopKaku - Int(dblStopKaku / 6.28318530717958) * 6.28318530717958
+            dblKaishiKaku = dblKaishiKaku - Int(dblKaishiKaku / PAI2) * PAI2
+            dblStopKaku = dblStopKaku - Int(dblStopKaku / PAI2) * PAI2
 
             ''dblKaishiKakuとdblStopKakuの大小関係を
             ''見てdblKaishiKakuより小さい
             ''場合は２πをdblKaishiKakuから引く
-            If dblStopKaku <= dblKaishiKaku Then dblKaishiKaku = dblKaishiKaku - 6.28318530717958
+            If dblStopKaku <= dblKaishiKaku Then dblKaishiKaku = dblKaishiKaku - PAI2
         End If
                   
         If udtEllipse.dblHenpeiritsu = 0 Then
@@ -509,7 +509,7 @@ Module JwwDataModify
             ModifyBlock.dblScaleX = .dblScaleX * ((dblScaleX * System.Math.Cos(.dblRotation)) + (dblScaleY * System.Math.Sin(.dblRotation)))
             ModifyBlock.dblScaleY = .dblScaleY * ((-dblScaleX * System.Math.Sin(.dblRotation)) + (dblScaleY * System.Math.Cos(.dblRotation)))
             ModifyBlock.dblRotation = .dblRotation + dblAngle
-            ModifyBlock.dblRotation = ModifyBlock.dblRotation - Fix(ModifyBlock.dblRotation / 6.28318530717958) * 6.28318530717958
+            ModifyBlock.dblRotation = ModifyBlock.dblRotation - Fix(ModifyBlock.dblRotation / PAI2) * PAI2
         End With
     End Function
     
@@ -640,8 +640,8 @@ Module JwwDataModify
         dblStopAngle = GetAngle(udtEllipse.dblStartX, udtEllipse.dblStartY, udtPoints(intStopIndex).dblX, udtPoints(intStopIndex).dblY) - udtEllipse.dblKatamukiKaku
 
         ''長方形を真円にして、x座標上に変換する。
-        dblStartAngle = ChangeAngle(dblStartAngle, 1, 1 / udtEllipse.dblHenpeiritsu) + 1.570796326794895
-        dblStopAngle = ChangeAngle(dblStopAngle, 1, 1 / udtEllipse.dblHenpeiritsu) + 1.570796326794895
+        dblStartAngle = ChangeAngle(dblStartAngle, 1, 1 / udtEllipse.dblHenpeiritsu) + PAI0R5
+        dblStopAngle = ChangeAngle(dblStopAngle, 1, 1 / udtEllipse.dblHenpeiritsu) + PAI0R5
 
         ''開始角、終了角を楕円に戻す
         dblStartAngle = ChangeAngle(dblStartAngle, 1, udtEllipse.dblHenpeiritsu) + udtEllipse.dblKatamukiKaku
@@ -851,7 +851,7 @@ ErrorHandler:
             ''丸
             If udtDot.udtAttribute.bytPenStyle = 100 Then
                 ModifyDot.dblKaitenKaku = ModifyDot.dblKaitenKaku + dblAngle
-                ModifyDot.dblKaitenKaku = ModifyDot.dblKaitenKaku - Fix(ModifyDot.dblKaitenKaku / 6.28318530717958) * 6.28318530717958
+                ModifyDot.dblKaitenKaku = ModifyDot.dblKaitenKaku - Fix(ModifyDot.dblKaitenKaku / PAI2) * PAI2
             End If
         End With
     End Function
@@ -1106,7 +1106,7 @@ ErrorHandler:
         
         dblDenomination = dblA * dblE - dblD * dblB
         
-        If Math.Abs(dblDenomination) < 1E-05 Then
+        If Math.Abs(dblDenomination) < ZERO Then
             ''平行である場合
             GetCrossPoint.shtInfomation = 0
         Else
@@ -1195,8 +1195,8 @@ ErrorHandler:
             ModifyText = udtText
             
             ''角度を求める
-            dblSin = System.Math.Sin(udtText.dblKakudo * 0.017453292519943278)
-            dblCos = System.Math.Cos(udtText.dblKakudo * 0.017453292519943278)
+            dblSin = System.Math.Sin(udtText.dblKakudo * RAD_CHANGE)
+            dblCos = System.Math.Cos(udtText.dblKakudo * RAD_CHANGE)
 
             ''計算関係がわからない
             If (.udtAttribute.shtFlg And 32) <> 0 Then
@@ -1256,7 +1256,7 @@ ErrorHandler:
             ModifyText.dblStartY = udtRightBottom.dblY
             ModifyText.dblEndX = udtEnd.dblX
             ModifyText.dblEndY = udtEnd.dblY
-            ModifyText.dblKakudo = JwwDataModify.GetAngle(ModifyText.dblStartX, ModifyText.dblStartY, ModifyText.dblEndX, ModifyText.dblEndY) / 0.017453292519943278
+            ModifyText.dblKakudo = JwwDataModify.GetAngle(ModifyText.dblStartX, ModifyText.dblStartY, ModifyText.dblEndX, ModifyText.dblEndY) / RAD_CHANGE
             
             ''単位ベクトルを移動して倍率を求める
             udtLeftTop = JwwDataModify.MovePoint(dblCos, dblSin, 0, 0, 0, 0, dblScaleX, dblScaleY, dblAngle)
@@ -1367,23 +1367,23 @@ ErrorHandler:
         
         ''Ｘ座標判定
         If _
-            (dblRectX1 - 1E-05 <= dblPointX And _
-             dblPointX <= dblRectX2 + 1E-05) _
+            (dblRectX1 - ZERO <= dblPointX And _
+             dblPointX <= dblRectX2 + ZERO) _
                       Or _
-            (dblRectX2 - 1E-05 <= dblPointX And _
-             dblPointX <= dblRectX1 + 1E-05) _
+            (dblRectX2 - ZERO <= dblPointX And _
+             dblPointX <= dblRectX1 + ZERO) _
                       Or _
-            (dblRectX1 = dblRectX2 And System.Math.Abs(dblRectX1 - dblPointX) < 1E-05) _
+            (dblRectX1 = dblRectX2 And System.Math.Abs(dblRectX1 - dblPointX) < ZERO) _
         Then
         ''Ｙ座標判定
            If _
-            (dblRectY1 - 1E-05 <= dblPointY And _
-             dblPointY <= dblRectY2 + 1E-05) _
+            (dblRectY1 - ZERO <= dblPointY And _
+             dblPointY <= dblRectY2 + ZERO) _
                       Or _
-            (dblRectY2 - 1E-05 <= dblPointY And _
-             dblPointY <= dblRectY1 + 1E-05) _
+            (dblRectY2 - ZERO <= dblPointY And _
+             dblPointY <= dblRectY1 + ZERO) _
                       Or _
-            (dblRectY1 = dblRectY2 And System.Math.Abs(dblRectY1 - dblPointY) < 1E-05) _
+            (dblRectY1 = dblRectY2 And System.Math.Abs(dblRectY1 - dblPointY) < ZERO) _
             Then
                 JudgePointInRect = True
             End If
@@ -1422,19 +1422,19 @@ ErrorHandler:
         
         ''開始角が360度を超えていたら開始角から360度を減算
         ''6.28318530717958
-        dblStartAngle = dblStartAngle - (Int(dblStartAngle / 6.28318530717958)) * 6.28318530717958
+        dblStartAngle = dblStartAngle - (Int(dblStartAngle / PAI2)) * PAI2
         
         ''終了角が360度を超えていたら終了角から360度を減算
-        If dblStopAngle <> 6.28318530717958 Then dblStopAngle = dblStopAngle - (Int(dblStopAngle / 6.28318530717958)) * 6.28318530717958
+        If dblStopAngle <> PAI2 Then dblStopAngle = dblStopAngle - (Int(dblStopAngle / PAI2)) * PAI2
                 
-        If Math.Abs(dblStopAngle - dblStartAngle) < 1E-05 Then
+        If Math.Abs(dblStopAngle - dblStartAngle) < ZERO Then
         ''開始角と終了角が等しい場合
             JudgePointInSector = True
         
         ElseIf dblStopAngle < dblStartAngle Then
         ''終了角が開始角より小さい場合
             JudgePointInSector = _
-                JwwDataModify.JudgePointInSector(dblPointX, dblPointY, dblCenterX, dblCenterY, dblStartAngle, 6.28318530717958) Or _
+                JwwDataModify.JudgePointInSector(dblPointX, dblPointY, dblCenterX, dblCenterY, dblStartAngle, PAI2) Or _
                 JwwDataModify.JudgePointInSector(dblPointX, dblPointY, dblCenterX, dblCenterY, 0, dblStopAngle)
         
         Else
@@ -1478,23 +1478,23 @@ ErrorHandler:
                             GetAngle = Math.Atan(dblDY / dblDX)
                             
                         Case Is < 0
-                            GetAngle = Math.Atan(dblDY / dblDX) + 3.14159265358979
+                            GetAngle = Math.Atan(dblDY / dblDX) + PAI
                         
                         Case Else
-                            GetAngle = 1.570796326794895
+                            GetAngle = PAI0R5
                     End Select
                                 
                 Case Else
                 ''０度未満
                     Select Case dblDX
                         Case Is > 0
-                            GetAngle = Math.Atan(dblDY / dblDX) + 6.28318530717958
+                            GetAngle = Math.Atan(dblDY / dblDX) + PAI2
                             
                         Case Is < 0
-                            GetAngle = Math.Atan(dblDY / dblDX) + 3.14159265358979
+                            GetAngle = Math.Atan(dblDY / dblDX) + PAI
                         
                         Case Else
-                            GetAngle = 4.712388980384685
+                            GetAngle = PAI1R5
                     End Select
             End Select
         End If
