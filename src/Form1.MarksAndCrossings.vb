@@ -40,7 +40,7 @@ Partial Public Class Form1
     '**********************
     Private Sub TextJob(ByVal dblX1 As Double, ByVal dblY1 As Double, ByVal lngCount As Long)
 
-        Dim dblTanni As Double      '単位変換
+        Dim dblKakudo As Double     '角度
         Dim strCode As String       '登録コード
         Dim dblMojiW As Double      '文字幅
         Dim HenkouText As String    '連番処理後の文字列
@@ -54,9 +54,9 @@ Partial Public Class Form1
 
         '角度
         If Me.CheckBox44.Checked Then
-            dblTanni = Val(Me.TextBox17.Text)
+            dblKakudo = Val(Me.TextBox17.Text)
         Else
-            dblTanni = 0
+            dblKakudo = 0
         End If
 
         '登録コード
@@ -95,9 +95,9 @@ Partial Public Class Form1
             .Append(" ")
             ' RAD_CHANGE is π/180, which turns degrees into radians. Width and height
             ' together give the text direction: width 10 at 30° writes 8.66 and 5.
-            .Append(CStr(dblMojiW * System.Math.Cos(dblTanni * RAD_CHANGE)))  'X方向サイズ.
+            .Append(CStr(dblMojiW * System.Math.Cos(dblKakudo * RAD_CHANGE)))  'X方向サイズ.
             .Append(" ")
-            .Append(CStr(dblMojiW * System.Math.Sin(dblTanni * RAD_CHANGE)))  'Ｙ方向サイズ.
+            .Append(CStr(dblMojiW * System.Math.Sin(dblKakudo * RAD_CHANGE)))  'Ｙ方向サイズ.
             .Append(" ")
             .Append(Chr(34))
             .Append(HenkouText)
@@ -131,7 +131,7 @@ Partial Public Class Form1
     Private Sub PointMarkJob(ByVal dblX1 As Double, ByVal dblY1 As Double)
 
         Dim dblPointW, dblPointH As Double
-        Dim intMarkSafe As Integer
+        Dim intMarkCode As Integer
 
         dblPointW = Val(Me.TextBox6.Text)
         dblPointH = Val(Me.TextBox15.Text)
@@ -139,9 +139,9 @@ Partial Public Class Form1
         ' This maps the list position to a mark code. Index 7 gives 1 and 8 gives 2. Indexes 0 to
         ' 6 give -7 to -1, and -1 (no selection) gives -8.
         If Me.ComboBox15.SelectedIndex >= 7 Then
-            intMarkSafe = Me.ComboBox15.SelectedIndex - 6
+            intMarkCode = Me.ComboBox15.SelectedIndex - 6
         Else
-            intMarkSafe = Me.ComboBox15.SelectedIndex - 7
+            intMarkCode = Me.ComboBox15.SelectedIndex - 7
         End If
 
         'フォーマット: pt x y 幅 高さ マークコード().
@@ -155,7 +155,7 @@ Partial Public Class Form1
             .Append(" ")
             .Append(CStr(dblPointH))
             .Append(" ")
-            .Append(CStr(intMarkSafe))
+            .Append(CStr(intMarkCode))
             .Append(vbCrLf)
         End With
     End Sub
@@ -534,11 +534,11 @@ Partial Public Class Form1
 
     Private Sub Cross_Circle_Line(ByVal Circle As jwc_tenp_read.P_Enko, ByVal Line As jwc_tenp_read.P_Sen)
 
-        Dim dblDistance As Double '線の角度
-        Dim dblTouraji As Double '仮の座標と円の中心点との直線距離(Double型)
-        Dim pntTouraji As JwwDataGlobal.Point '求める座標の仮の座標
+        Dim dblLineAngle As Double '線の角度
+        Dim dblGap As Double '仮の座標と円の中心点との直線距離と半径との差
+        Dim pntFoot As JwwDataGlobal.Point '求める座標の仮の座標
         Dim pntReturnPnt As JwwDataGlobal.Point '求める座標
-        Dim dblDarstance_TP_CP As Double '仮の座標と円の中心点との直線距離(Double型)
+        Dim dblDistance_TP_CP As Double '仮の座標と円の中心点との直線距離(Double型)
         Dim dblKyori As Double '水平距離と仮の座標と端点との直線距離
 
 
@@ -547,37 +547,37 @@ Partial Public Class Form1
         End If
 
         '始点と終点の中点とし中心点の垂線と直線との交点を求める
-        pntTouraji = GetPointOnPerpendicular(Circle.dblX1, Circle.dblY1, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2)
+        pntFoot = GetPointOnPerpendicular(Circle.dblX1, Circle.dblY1, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2)
 
         '円中心と仮の座標との距離を求める
-        dblDarstance_TP_CP = GetDistancePointPoint(pntTouraji.dblX, pntTouraji.dblY, Circle.dblX1, Circle.dblY1)
+        dblDistance_TP_CP = GetDistancePointPoint(pntFoot.dblX, pntFoot.dblY, Circle.dblX1, Circle.dblY1)
 
         '仮の座標と円の中心点との直線距離と半径の長さと比べて同じなら、交点として設定
-        dblTouraji = dblDarstance_TP_CP - Circle.dblHankei
+        dblGap = dblDistance_TP_CP - Circle.dblHankei
 
         ' The line counts as tangent when the foot of the perpendicular is within 1e-5 of the
         ' radius.
-        If dblTouraji >= -ZERO AndAlso dblTouraji <= ZERO Then
+        If dblGap >= -ZERO AndAlso dblGap <= ZERO Then
             '交点が円弧上と直線上にあるかどうかを判断
-            If JudgePointOnEllipse(pntTouraji.dblX, pntTouraji.dblY, Circle) AndAlso _
-                JudgePointInRect(pntTouraji.dblX, pntTouraji.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
+            If JudgePointOnEllipse(pntFoot.dblX, pntFoot.dblY, Circle) AndAlso _
+                JudgePointInRect(pntFoot.dblX, pntFoot.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
                 '交点として設定
-                dblCrossX.Add(pntTouraji.dblX)
-                dblCrossY.Add(pntTouraji.dblY)
+                dblCrossX.Add(pntFoot.dblX)
+                dblCrossY.Add(pntFoot.dblY)
                 '交点カウントを加算
                 lngCrossCount = lngCrossCount + 1
             End If
-        ElseIf dblTouraji > 0 Then
+        ElseIf dblGap > 0 Then
             '円と垂線は交わり無い場合
             '処理なし
-        ElseIf dblTouraji < 0 Then
+        ElseIf dblGap < 0 Then
             '水平距離を求める
-            dblKyori = Math.Sqrt(Math.Pow(Circle.dblHankei, 2) - Math.Pow(dblDarstance_TP_CP, 2))
+            dblKyori = Math.Sqrt(Math.Pow(Circle.dblHankei, 2) - Math.Pow(dblDistance_TP_CP, 2))
             '頂点角度を求める
-            dblDistance = GetAngle(Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2)
+            dblLineAngle = GetAngle(Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2)
             '中点に水平距離を引いて水平距離の始点の座標を求める
-            pntReturnPnt.dblX = pntTouraji.dblX - dblKyori * Math.Cos(dblDistance)
-            pntReturnPnt.dblY = pntTouraji.dblY - dblKyori * Math.Sin(dblDistance)
+            pntReturnPnt.dblX = pntFoot.dblX - dblKyori * Math.Cos(dblLineAngle)
+            pntReturnPnt.dblY = pntFoot.dblY - dblKyori * Math.Sin(dblLineAngle)
             ' A candidate is kept only if it lies on the circle or arc (JudgePointOnEllipse passes
             ' any point of a full circle) and on the segment (JudgePointInRect, within 1e-5).
             If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle) AndAlso _
@@ -590,8 +590,8 @@ Partial Public Class Form1
                 lngCrossCount = lngCrossCount + 1
             End If
             '中点に水平距離を加えて水平距離の端点の座標を求める
-            pntReturnPnt.dblX = pntTouraji.dblX + dblKyori * Math.Cos(dblDistance)
-            pntReturnPnt.dblY = pntTouraji.dblY + dblKyori * Math.Sin(dblDistance)
+            pntReturnPnt.dblX = pntFoot.dblX + dblKyori * Math.Cos(dblLineAngle)
+            pntReturnPnt.dblY = pntFoot.dblY + dblKyori * Math.Sin(dblLineAngle)
             If JudgePointOnEllipse(pntReturnPnt.dblX, pntReturnPnt.dblY, Circle) AndAlso _
                 JudgePointInRect(pntReturnPnt.dblX, pntReturnPnt.dblY, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2) Then
                 '線と円の交点になるかを求める
@@ -616,7 +616,7 @@ Partial Public Class Form1
         Dim dblKaku_2 As Double '求める座標を円中心を頂点とした三角の三つ目の線の角度
         Dim pntReturnPnt As JwwDataGlobal.Point '求める座標
         Dim dblDistance As Double '2円中心点の距離
-        Dim dblTouraji As Double '2円中心間距離と2円半径の和との差
+        Dim dblGap As Double '2円中心間距離と2円半径の和との差
         'パス作業ポインタ＆回転座標
         If (Circle_1.dblHenpei <> 1) And (Circle_1.dblHenpei <> 0) Then
             Exit Sub
@@ -628,16 +628,16 @@ Partial Public Class Form1
         dblLengthAngle = GetAngle(Circle_1.dblX1, Circle_1.dblY1, Circle_2.dblX1, Circle_2.dblY1)
 
         '2円中心間距離と2円半径の長さと比べて外接する場合
-        dblTouraji = dblDistance - (Circle_1.dblHankei + Circle_2.dblHankei)
+        dblGap = dblDistance - (Circle_1.dblHankei + Circle_2.dblHankei)
         ' Circles touching from inside (centres more than 1e-5 apart, at a distance within 1e-5 of
         ' the radius difference) touch too. When the first circle is the smaller, the point lies
         ' opposite the second's centre.
         If dblDistance > ZERO AndAlso Math.Abs(dblDistance - Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei)) <= ZERO Then
-            dblTouraji = 0
+            dblGap = 0
             If Circle_1.dblHankei < Circle_2.dblHankei Then dblLengthAngle = dblLengthAngle + Math.PI
         End If
         '外接または内接する場合の判断を行う
-        If (dblTouraji >= -ZERO AndAlso dblTouraji <= ZERO) Then
+        If (dblGap >= -ZERO AndAlso dblGap <= ZERO) Then
             pntReturnPnt.dblX = Circle_1.dblX1 + Circle_1.dblHankei * Math.Cos(dblLengthAngle)
             pntReturnPnt.dblY = Circle_1.dblY1 + Circle_1.dblHankei * Math.Sin(dblLengthAngle)
 
@@ -649,11 +649,11 @@ Partial Public Class Form1
                 '交点カウントを加算
                 lngCrossCount = lngCrossCount + 1
             End If
-        ElseIf dblTouraji > ZERO Then
+        ElseIf dblGap > ZERO Then
             '処理なし
         ElseIf dblDistance < Math.Abs(Circle_1.dblHankei - Circle_2.dblHankei) OrElse dblDistance = 0 Then
             '一方の円が他方の内側にある（同心円を含む）場合、交点なし
-        ElseIf dblTouraji < ZERO Then
+        ElseIf dblGap < ZERO Then
 
             '内接する場合
             '線の角度を求める

@@ -87,7 +87,7 @@ Partial Public Class Form1
         msg1 = ""
         msgbox_cnt = ""
 
-        Dim intEnkoCross(1) As Point2
+        Dim udtEnkoEdge(1) As Point2
         Dim blnEnkoCross As Boolean : blnEnkoCross = False
         '入力チェック
 
@@ -213,11 +213,11 @@ Partial Public Class Form1
                     If .JwcTempData.SudtEnko(lngI).bytZenenFlag <> 1 Then
                         ' The result replaces the two-slot array declared at the top, and the loop
                         ' below walks whatever bound it comes back with.
-                        intEnkoCross = CircleEdgePoints(.JwcTempData.SudtEnko(lngI))
-                        For intZ = 0 To UBound(intEnkoCross)
+                        udtEnkoEdge = CircleEdgePoints(.JwcTempData.SudtEnko(lngI))
+                        For intZ = 0 To UBound(udtEnkoEdge)
                             If .JwcTempData.SudtEnko(lngI).dblHenpei = 1.0# Then
-                                dblCrossX.Add(intEnkoCross(intZ).dblX)
-                                dblCrossY.Add(intEnkoCross(intZ).dblY)
+                                dblCrossX.Add(udtEnkoEdge(intZ).dblX)
+                                dblCrossY.Add(udtEnkoEdge(intZ).dblY)
                                 lngTantenCount += 1
                             Else
                                 blnEnkoCross = True

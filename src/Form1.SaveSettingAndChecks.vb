@@ -162,10 +162,10 @@ Partial Public Class Form1
 	Private Function DataCheck() As Boolean
 		
 		Dim bolCheck As Boolean
-		Dim bol00Check As Boolean
+		Dim bolMarkCheck As Boolean
 		
 		'初期化
-		bol00Check = False
+		bolMarkCheck = False
 		' The function returns False at every early exit. The caller reads intErrorNo, which
 		' indexes strErrorMessage below, to tell which check failed.
 		DataCheck = False
@@ -198,10 +198,10 @@ Partial Public Class Form1
 		'図面が選択されているか*
 		Select Case True
 			Case CheckBox1.Checked, CheckBox2.Checked, CheckBox3.Checked, CheckBox4.Checked, CheckBox5.Checked, CheckBox6.Checked, CheckBox7.Checked, CheckBox8.Checked, CheckBox9.Checked
-				bol00Check = True
+				bolMarkCheck = True
 			Case Else
 		End Select
-		If bol00Check = False Then
+		If bolMarkCheck = False Then
 			intErrorNo = 10
 			Exit Function
 		End If

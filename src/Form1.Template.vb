@@ -25,16 +25,13 @@ Partial Public Class Form1
         Dim Xd2 As Double          '座標保管場所
         Dim Yd2 As Double          '座標保管場所
 
-        ' strGLayerN holds the last hex value written after ly, and sbuff the last one written
-        ' after lg.
         Dim strGLayerN As String   'ｸﾞﾙｰﾌﾟﾚｲﾔｰ番号保存用
         Dim strLayerN As String    'ﾚｲﾔｰ番号保存用
         ' Col_No always records the element's own colour, even when intLineColor forces another,
         ' so a forced lc is written again each time the stored colour changes. It is shared by the
         ' lc and cn branches.
         Dim Col_No As String       'ｶﾗｰ番号保存用
-        Dim buff As String         'ﾗｲﾝﾀｲﾌﾟ保存用
-        Dim sbuff As String        '文字種類保存
+        Dim strTypeN As String     'ﾗｲﾝﾀｲﾌﾟ保存用
 
         Dim KatamukiKaku As Double
 
@@ -42,11 +39,10 @@ Partial Public Class Form1
         ' its lc or lt line where that kind writes them. They are shared by every element kind
         ' below. A layer, colour or type set by a line therefore still holds for a following arc,
         ' text or dimension, and is not written again.
-        sbuff = ""
         strGLayerN = ""
         strLayerN = ""
         Col_No = ""
-        buff = ""
+        strTypeN = ""
 
         ' An intLineType above 0 replaces every element's type, and 0 keeps the stored
         ' type. It is written once up front so the forced type is already set for texts, points
@@ -78,16 +74,16 @@ Partial Public Class Form1
                     Call MojiRotation(dbl_X, dbl_Y, Xe, Ye, dbl_Kakudo)
                     ' Group and layer numbers are written in lowercase hex, so a shtGLayer of 10
                     ' is written as lga and a shtLayer of 15 as lyf.
-                    If sbuff <> StrConv(Hex(.JwcTempData.SudtSen(i).shtGLayer), vbLowerCase) Then
-                        sbuff = StrConv(Hex(.JwcTempData.SudtSen(i).shtGLayer), vbLowerCase)
+                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtSen(i).shtGLayer), vbLowerCase) Then
+                        strGLayerN = StrConv(Hex(.JwcTempData.SudtSen(i).shtGLayer), vbLowerCase)
                         strWbuff.Append("lg")
-                        strWbuff.Append(sbuff)
+                        strWbuff.Append(strGLayerN)
                         strWbuff.Append(vbCrLf)
                     End If
-                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtSen(i).shtLayer), vbLowerCase) Then
-                        strGLayerN = StrConv(Hex(.JwcTempData.SudtSen(i).shtLayer), vbLowerCase)
+                    If strLayerN <> StrConv(Hex(.JwcTempData.SudtSen(i).shtLayer), vbLowerCase) Then
+                        strLayerN = StrConv(Hex(.JwcTempData.SudtSen(i).shtLayer), vbLowerCase)
                         strWbuff.Append("ly")
-                        strWbuff.Append(strGLayerN)
+                        strWbuff.Append(strLayerN)
                         strWbuff.Append(vbCrLf)
                     End If
                     If Col_No <> CStr(.JwcTempData.SudtSen(i).shtPenColor) Then
@@ -105,17 +101,17 @@ Partial Public Class Form1
                         End If
 
                     End If
-                    If buff <> CStr(.JwcTempData.SudtSen(i).shtType) Then
-                        buff = .JwcTempData.SudtSen(i).shtType
-                        ' buff tracks the stored type, not the one written, so the forced type is
-                        ' written again each time the stored type changes.
+                    If strTypeN <> CStr(.JwcTempData.SudtSen(i).shtType) Then
+                        strTypeN = .JwcTempData.SudtSen(i).shtType
+                        ' strTypeN tracks the stored type, not the one written, so the forced type
+                        ' is written again each time the stored type changes.
                         If intLineType > 0 Then
                             strWbuff.Append("lt")
                             strWbuff.Append(CStr(intLineType))
                             strWbuff.Append(vbCrLf)
                         Else
                             strWbuff.Append("lt")
-                            strWbuff.Append(buff)
+                            strWbuff.Append(strTypeN)
                             strWbuff.Append(vbCrLf)
                         End If
                     End If
@@ -143,16 +139,16 @@ Partial Public Class Form1
                     .JwcTempData.SudtEnko(i).dblHankei = (.JwcTempData.SudtEnko(i).dblHankei)
                     Call MojiRotation(dbl_X, dbl_Y, Xs, Ys, dbl_Kakudo)
 
-                    If sbuff <> StrConv(Hex(.JwcTempData.SudtEnko(i).shtGLayer), vbLowerCase) Then
-                        sbuff = StrConv(Hex(.JwcTempData.SudtEnko(i).shtGLayer), vbLowerCase)
+                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtEnko(i).shtGLayer), vbLowerCase) Then
+                        strGLayerN = StrConv(Hex(.JwcTempData.SudtEnko(i).shtGLayer), vbLowerCase)
                         strWbuff.Append("lg")
-                        strWbuff.Append(sbuff)                'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
+                        strWbuff.Append(strGLayerN)                'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
-                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtEnko(i).shtLayer), vbLowerCase) Then
-                        strGLayerN = StrConv(Hex(.JwcTempData.SudtEnko(i).shtLayer), vbLowerCase)
+                    If strLayerN <> StrConv(Hex(.JwcTempData.SudtEnko(i).shtLayer), vbLowerCase) Then
+                        strLayerN = StrConv(Hex(.JwcTempData.SudtEnko(i).shtLayer), vbLowerCase)
                         strWbuff.Append("ly")
-                        strWbuff.Append(strGLayerN)           'ﾚｲﾔｰ
+                        strWbuff.Append(strLayerN)           'ﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
                     If Col_No <> CStr(.JwcTempData.SudtEnko(i).shtPenColor) Then
@@ -169,15 +165,15 @@ Partial Public Class Form1
 
 
                     End If
-                    If buff <> CStr(.JwcTempData.SudtEnko(i).shtType) Then
-                        buff = .JwcTempData.SudtEnko(i).shtType
+                    If strTypeN <> CStr(.JwcTempData.SudtEnko(i).shtType) Then
+                        strTypeN = .JwcTempData.SudtEnko(i).shtType
                         If intLineType > 0 Then
                             strWbuff.Append("lt")
                             strWbuff.Append(CStr(intLineType))
                             strWbuff.Append(vbCrLf)
                         Else
                             strWbuff.Append("lt")
-                            strWbuff.Append(buff)
+                            strWbuff.Append(strTypeN)
                             strWbuff.Append(vbCrLf)
                         End If
                     End If
@@ -219,16 +215,16 @@ Partial Public Class Form1
                     Ye = .JwcTempData.SudtMoji(i).dbl_LY
                     Call MojiRotation(0, 0, Xe, Ye, dbl_Kakudo)
 
-                    If sbuff <> StrConv(Hex(.JwcTempData.SudtMoji(i).shtGLayer), vbLowerCase) Then
-                        sbuff = StrConv(Hex(.JwcTempData.SudtMoji(i).shtGLayer), vbLowerCase)
+                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtMoji(i).shtGLayer), vbLowerCase) Then
+                        strGLayerN = StrConv(Hex(.JwcTempData.SudtMoji(i).shtGLayer), vbLowerCase)
                         strWbuff.Append("lg")
-                        strWbuff.Append(sbuff)               'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
+                        strWbuff.Append(strGLayerN)               'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
-                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtMoji(i).shtLayer), vbLowerCase) Then
-                        strGLayerN = StrConv(Hex(.JwcTempData.SudtMoji(i).shtLayer), vbLowerCase)
+                    If strLayerN <> StrConv(Hex(.JwcTempData.SudtMoji(i).shtLayer), vbLowerCase) Then
+                        strLayerN = StrConv(Hex(.JwcTempData.SudtMoji(i).shtLayer), vbLowerCase)
                         strWbuff.Append("ly")
-                        strWbuff.Append(strGLayerN)          'ﾚｲﾔｰ
+                        strWbuff.Append(strLayerN)          'ﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
                     ' Text colour shares Col_No with line and arc colours, so cn is written only
@@ -287,16 +283,16 @@ Partial Public Class Form1
                     Ys = .JwcTempData.Sudtten(i).dblY1 + dbl_Y + dblOffSetY
                     Call MojiRotation(dbl_X, dbl_Y, Xs, Ys, dbl_Kakudo)
 
-                    If sbuff <> StrConv(Hex(.JwcTempData.Sudtten(i).shtGLayer), vbLowerCase) Then
-                        sbuff = StrConv(Hex(.JwcTempData.Sudtten(i).shtGLayer), vbLowerCase)
+                    If strGLayerN <> StrConv(Hex(.JwcTempData.Sudtten(i).shtGLayer), vbLowerCase) Then
+                        strGLayerN = StrConv(Hex(.JwcTempData.Sudtten(i).shtGLayer), vbLowerCase)
                         strWbuff.Append("lg")
-                        strWbuff.Append(sbuff)                'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
+                        strWbuff.Append(strGLayerN)                'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
-                    If strGLayerN <> StrConv(Hex(.JwcTempData.Sudtten(i).shtLayer), vbLowerCase) Then
-                        strGLayerN = StrConv(Hex(.JwcTempData.Sudtten(i).shtLayer), vbLowerCase)
+                    If strLayerN <> StrConv(Hex(.JwcTempData.Sudtten(i).shtLayer), vbLowerCase) Then
+                        strLayerN = StrConv(Hex(.JwcTempData.Sudtten(i).shtLayer), vbLowerCase)
                         strWbuff.Append("ly")
-                        strWbuff.Append(strGLayerN)           'ﾚｲﾔｰ
+                        strWbuff.Append(strLayerN)           'ﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
 
@@ -346,16 +342,16 @@ Partial Public Class Form1
             ''ソリッド
             If UBound(.JwcTempData.SudtSolid) <> 0 Then 'ソリッド
                 For i = 1 To UBound(.JwcTempData.SudtSolid)
-                    If sbuff <> StrConv(Hex(.JwcTempData.SudtSolid(i).shtGLayer), vbLowerCase) Then
-                        sbuff = StrConv(Hex(.JwcTempData.SudtSolid(i).shtGLayer), vbLowerCase)
+                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtSolid(i).shtGLayer), vbLowerCase) Then
+                        strGLayerN = StrConv(Hex(.JwcTempData.SudtSolid(i).shtGLayer), vbLowerCase)
                         strWbuff.Append("lg")
-                        strWbuff.Append(sbuff)        'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
+                        strWbuff.Append(strGLayerN)        'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
-                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtSolid(i).shtLayer), vbLowerCase) Then
-                        strGLayerN = StrConv(Hex(.JwcTempData.SudtSolid(i).shtLayer), vbLowerCase)
+                    If strLayerN <> StrConv(Hex(.JwcTempData.SudtSolid(i).shtLayer), vbLowerCase) Then
+                        strLayerN = StrConv(Hex(.JwcTempData.SudtSolid(i).shtLayer), vbLowerCase)
                         strWbuff.Append("ly")
-                        strWbuff.Append(strGLayerN)   'ﾚｲﾔｰ
+                        strWbuff.Append(strLayerN)   'ﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
                     ' Every solid writes lc10 with its own intPenColor, whatever intLineColor is,
@@ -473,16 +469,16 @@ Partial Public Class Form1
                     Ye = .JwcTempData.SudtSunpou(i).SudtSen.dblY2 + dbl_Y + dblOffSetY
                     Call MojiRotation(dbl_X, dbl_Y, Xs, Ys, dbl_Kakudo)
                     Call MojiRotation(dbl_X, dbl_Y, Xe, Ye, dbl_Kakudo)
-                    If sbuff <> StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtGLayer), vbLowerCase) Then
-                        sbuff = StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtGLayer), vbLowerCase)
+                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtGLayer), vbLowerCase) Then
+                        strGLayerN = StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtGLayer), vbLowerCase)
                         strWbuff.Append("lg")
-                        strWbuff.Append(sbuff)                        'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
+                        strWbuff.Append(strGLayerN)                        'ｸﾞﾙｰﾌﾟﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
-                    If strGLayerN <> StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtLayer), vbLowerCase) Then
-                        strGLayerN = StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtLayer), vbLowerCase)
+                    If strLayerN <> StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtLayer), vbLowerCase) Then
+                        strLayerN = StrConv(Hex(.JwcTempData.SudtSunpou(i).SudtSen.shtLayer), vbLowerCase)
                         strWbuff.Append("ly")
-                        strWbuff.Append(strGLayerN)                   'ﾚｲﾔｰ
+                        strWbuff.Append(strLayerN)                   'ﾚｲﾔｰ
                         strWbuff.Append(vbCrLf)
                     End If
                     If Col_No <> CStr(.JwcTempData.SudtSunpou(i).SudtSen.shtPenColor) Then
@@ -497,15 +493,15 @@ Partial Public Class Form1
                             strWbuff.Append(vbCrLf)
                         End If
                     End If
-                    If buff <> CStr(.JwcTempData.SudtSunpou(i).SudtSen.shtType) Then
-                        buff = .JwcTempData.SudtSunpou(i).SudtSen.shtType
+                    If strTypeN <> CStr(.JwcTempData.SudtSunpou(i).SudtSen.shtType) Then
+                        strTypeN = .JwcTempData.SudtSunpou(i).SudtSen.shtType
                         If intLineType > 0 Then
                             strWbuff.Append("lt")
                             strWbuff.Append(CStr(intLineType))
                             strWbuff.Append(vbCrLf)
                         Else
                             strWbuff.Append("lt")
-                            strWbuff.Append(buff)
+                            strWbuff.Append(strTypeN)
                             strWbuff.Append(vbCrLf)
                         End If
                     End If

@@ -9,7 +9,6 @@ Module GetPerpendicular
         Dim dblB As Double   '直線の式の b
         Dim dblC As Double   '直線の式の c
         Dim dblAns As Double '解を入れておく
-        Dim Versement As Double = 0.00001
 
 
         ' Coefficients of a*x + b*y + c = 0. CDec throws OverflowException beyond the Decimal

@@ -1457,15 +1457,15 @@ Module JwwDataGlobal
             Else
                 intColorRange = 8
             End If
-            Dim sglTemp As Integer
+            Dim intTempColor As Integer
 
-            sglTemp = udtHeader.intPenColor(intPenColor)
+            intTempColor = udtHeader.intPenColor(intPenColor)
             ' A pen whose colour equals pen 0 is replaced by its RGB complement before matching,
             ' so it maps to the standard colour nearest that complement. With the ClearHeader
             ' defaults, pen 0 is white, the complement is black, and the result is pen 2. This is
             ' skipped when blnJWC is set.
-            If (sglTemp = udtHeader.intPenColor(0)) And (Not blnJWC) Then
-                sglTemp = 255 * 256 * 256 + 255 * 256 + 255 - sglTemp
+            If (intTempColor = udtHeader.intPenColor(0)) And (Not blnJWC) Then
+                intTempColor = 255 * 256 * 256 + 255 * 256 + 255 - intTempColor
             End If
 
             ' Distance is the sum of the absolute differences of the three bytes that RGB packs
@@ -1473,9 +1473,9 @@ Module JwwDataGlobal
             ' defaults: pen 102 is (255,0,0). Against pen 8 (255,0,128) the distance is 128;
             ' against pens 2, 4 and 5 it is 255.
             For intIndex = 1 To intColorRange
-                intDifferenceTemp(intIndex) = Math.Abs((udtHeader.intPenColor(intIndex) And 255) - (sglTemp And 255)) _
-                                           + Math.Abs((udtHeader.intPenColor(intIndex) And 255 * 256) - (sglTemp And 255 * 256)) \ 256 _
-                                           + Math.Abs((udtHeader.intPenColor(intIndex) And 255 * 256 * 256) - (sglTemp And 255 * 256 * 256)) \ 65536
+                intDifferenceTemp(intIndex) = Math.Abs((udtHeader.intPenColor(intIndex) And 255) - (intTempColor And 255)) _
+                                           + Math.Abs((udtHeader.intPenColor(intIndex) And 255 * 256) - (intTempColor And 255 * 256)) \ 256 _
+                                           + Math.Abs((udtHeader.intPenColor(intIndex) And 255 * 256 * 256) - (intTempColor And 255 * 256 * 256)) \ 65536
 
             Next
 

@@ -928,12 +928,12 @@ ErrorHandler:
     Public Function GetTextLength(ByRef udtText As Moji) As Single
         Dim sngValue As Single
         Dim dblKagi As Double
-        Dim strAtode As Boolean
+        Dim blnAtode As Boolean
         Dim strChar As String
         Dim intI As Integer
         
         ''文字列解析
-        strAtode = True
+        blnAtode = True
         
         For intI = 1 To Len(udtText.strString)
             Select Case Mid(udtText.strString, intI, 1)
@@ -947,9 +947,9 @@ ErrorHandler:
                     End If
                         
                     If Mid(udtText.strString, intI + 1, 1) = "^" Then
-                        strAtode = True
+                        blnAtode = True
                         intI = intI + 1
-                    ElseIf strAtode Then
+                    ElseIf blnAtode Then
                         Select Case Mid(udtText.strString, intI + 1, 1)
                             Case "!", "/", "_", "-", "#", "%", "\", "&"
                                 intI = intI + 1
@@ -965,12 +965,12 @@ ErrorHandler:
                                 
                             Case "*"
                             ''自動倍角チェックボックスOFF
-                                strAtode = False
+                                blnAtode = False
                                 intI = intI + 1
                                 
                             Case "^"
                             ''自動倍角チェックボックスＯＮ
-                                strAtode = True
+                                blnAtode = True
                                 intI = intI + 1
                                 
                             Case "u", "d", "c"
@@ -1093,7 +1093,7 @@ ErrorHandler:
         Dim dblD As Double
         Dim dblE As Double
         Dim dblF As Double
-        Dim dblDenomination As Double
+        Dim dblDenominator As Double
         
         ''分母を求める
         dblA = dblLineY1 - dblLineY2
@@ -1104,17 +1104,17 @@ ErrorHandler:
         dblE = dblLineX4 - dblLineX3
         dblF = dblLineX3 * dblLineY4 - dblLineX4 * dblLineY3
         
-        dblDenomination = dblA * dblE - dblD * dblB
+        dblDenominator = dblA * dblE - dblD * dblB
         
-        If Math.Abs(dblDenomination) < ZERO Then
+        If Math.Abs(dblDenominator) < ZERO Then
             ''平行である場合
             GetCrossPoint.shtInfomation = 0
         Else
             ''平行でない場合
             GetCrossPoint.shtInfomation = 1
             
-            GetCrossPoint.dblX = (dblB * dblF - dblE * dblC) / dblDenomination
-            GetCrossPoint.dblY = (dblD * dblC - dblA * dblF) / dblDenomination
+            GetCrossPoint.dblX = (dblB * dblF - dblE * dblC) / dblDenominator
+            GetCrossPoint.dblY = (dblD * dblC - dblA * dblF) / dblDenominator
             
             If GetCrossPoint.shtInfomation = 1 Then
                 If JudgePointInRect(GetCrossPoint.dblX, GetCrossPoint.dblY, dblLineX1, dblLineY1, dblLineX2, dblLineY2) Then GetCrossPoint.shtInfomation = GetCrossPoint.shtInfomation + 1
