@@ -542,10 +542,6 @@ Partial Public Class Form1
         Dim dblKyori As Double '水平距離と仮の座標と端点との直線距離
 
 
-        'パス作業ポインタ＆回転座標
-        If (Circle.dblHenpei <> 0) Then
-        End If
-
         '始点と終点の中点とし中心点の垂線と直線との交点を求める
         pntFoot = GetPointOnPerpendicular(Circle.dblX1, Circle.dblY1, Line.dblX1, Line.dblY1, Line.dblX2, Line.dblY2)
 
@@ -750,10 +746,9 @@ Partial Public Class Form1
 
 
         JudgePointOnEllipse = True
-' Label names are not case-sensitive, so the GoTo targets above land here. The result stays False
-' unless the line above set it.
-no_Exit:
-on_Exit:
+' The result stays False unless the line above set it.
+No_Exit:
+On_Exit:
     End Function
 
     '**********************

@@ -80,7 +80,6 @@ Partial Public Class Form1
 
         'チェック()
         Dim msgbox_cnt As String
-        Dim exit_msg As String : exit_msg = ""
         Dim msg1 As String
         Dim strDakenHantei As String : strDakenHantei = ""      '11/AUG/2011
 
@@ -460,7 +459,7 @@ Partial Public Class Form1
                         .Append(vbNewLine)
                         ' If ComboBox9 has no selection, C_Lay_Group stays 0. The same holds for
                         ' Lay with ComboBox18.
-                        C_Lay_Group = CInt(Val(ComboBox9.SelectedIndex + 1))
+                        C_Lay_Group = ComboBox9.SelectedIndex + 1
                     End If
                     If ComboBox18.SelectedIndex <> -1 Then
                         .Append("lt")
@@ -471,7 +470,7 @@ Partial Public Class Form1
                     If CheckBox46.Checked = True Then
                         ' Val reads only a leading number and gives 0 for text that is not a
                         ' number, so bad input gives a radius of 0 rather than an error.
-                        dblR = CDbl(Val(TextBox18.Text))
+                        dblR = Val(TextBox18.Text)
                     Else
                         dblR = 0.0#
                     End If
@@ -479,13 +478,13 @@ Partial Public Class Form1
                     '   指定倍率
                     If CheckBox45.Checked = True Then
                         ' When CheckBox45 is off, both widths are 0.
-                        dblH_Width = CDbl(Val(TextBox9.Text))
-                        dblV_Width = CDbl(Val(TextBox16.Text))
+                        dblH_Width = Val(TextBox9.Text)
+                        dblV_Width = Val(TextBox16.Text)
                     Else
                         dblH_Width = 0.0#
                         dblV_Width = 0.0#
                     End If
-                    For lngI = 0 To CInt(dblCrossX.Count - 1)
+                    For lngI = 0 To dblCrossX.Count - 1
                         dblX = CDbl(dblCrossX(lngI))
                         dblY = CDbl(dblCrossY(lngI))
 
@@ -549,7 +548,7 @@ Partial Public Class Form1
         ' A positive count of either kind gives one combined message. Each count part stays empty
         ' when its count is 0.
         If (lngTantenCount > 0 Or lngCrossCount > 0) Then
-            MsgBox(msg1 & msgbox_cnt & exit_msg & strDakenHantei & " を処理しました。", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Text)
+            MsgBox(msg1 & msgbox_cnt & strDakenHantei & " を処理しました。", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Text)
         Else
             If lngCrossCount = 0 And lngTantenCount = 0 Then
                 MsgBox("交点、端点はありませんでした。", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Text)

@@ -136,7 +136,6 @@ Partial Public Class Form1
                     ' Only dblKatamuki is adjusted for the placement angle, through KakudoHosei.
                     ' dblS_kaku and dblE_kaku are written as stored.
                     KatamukiKaku = KakudoHosei(.JwcTempData.SudtEnko(i).dblKatamuki, dbl_Kakudo)
-                    .JwcTempData.SudtEnko(i).dblHankei = (.JwcTempData.SudtEnko(i).dblHankei)
                     Call MojiRotation(dbl_X, dbl_Y, Xs, Ys, dbl_Kakudo)
 
                     If strGLayerN <> StrConv(Hex(.JwcTempData.SudtEnko(i).shtGLayer), vbLowerCase) Then
