@@ -243,8 +243,8 @@ Partial Public Class Form1
             End If
         End With
 
-        Dim C_Lay_Group As Integer
-        Dim dblR As Double
+        Dim intLineColor As Integer
+        Dim dblKaitenKaku As Double
         Dim dblX As Double
         Dim dblY As Double
 
@@ -450,45 +450,45 @@ Partial Public Class Form1
                         Exit Sub
                     End If
 
-                    Dim dblH_Width As Double
-                    Dim dblV_Width As Double
-                    Dim Lay As Integer
+                    Dim dblOffSetX As Double
+                    Dim dblOffSetY As Double
+                    Dim intLineType As Integer
                     If ComboBox9.SelectedIndex <> -1 Then
                         .Append("lc")
                         .Append(CStr(ComboBox9.SelectedIndex + 1))
                         .Append(vbNewLine)
-                        ' If ComboBox9 has no selection, C_Lay_Group stays 0. The same holds for
-                        ' Lay with ComboBox18.
-                        C_Lay_Group = ComboBox9.SelectedIndex + 1
+                        ' If ComboBox9 has no selection, intLineColor stays 0. The same holds
+                        ' for intLineType with ComboBox18.
+                        intLineColor = ComboBox9.SelectedIndex + 1
                     End If
                     If ComboBox18.SelectedIndex <> -1 Then
                         .Append("lt")
                         .Append(CStr(ComboBox18.SelectedIndex + 1))
                         .Append(vbNewLine)
-                        Lay = ComboBox18.SelectedIndex + 1
+                        intLineType = ComboBox18.SelectedIndex + 1
                     End If
                     If CheckBox46.Checked = True Then
                         ' Val reads only a leading number and gives 0 for text that is not a
-                        ' number, so bad input gives a radius of 0 rather than an error.
-                        dblR = Val(TextBox18.Text)
+                        ' number, so bad input gives an angle of 0 rather than an error.
+                        dblKaitenKaku = Val(TextBox18.Text)
                     Else
-                        dblR = 0.0#
+                        dblKaitenKaku = 0.0#
                     End If
                     '---------------------------------------------------------
                     '   指定倍率
                     If CheckBox45.Checked = True Then
-                        ' When CheckBox45 is off, both widths are 0.
-                        dblH_Width = Val(TextBox9.Text)
-                        dblV_Width = Val(TextBox16.Text)
+                        ' When CheckBox45 is off, both offsets are 0.
+                        dblOffSetX = Val(TextBox9.Text)
+                        dblOffSetY = Val(TextBox16.Text)
                     Else
-                        dblH_Width = 0.0#
-                        dblV_Width = 0.0#
+                        dblOffSetX = 0.0#
+                        dblOffSetY = 0.0#
                     End If
                     For lngI = 0 To dblCrossX.Count - 1
                         dblX = CDbl(dblCrossX(lngI))
                         dblY = CDbl(dblCrossY(lngI))
 
-                        Call Element_Data_Set_2(Czukei, dblX, dblY, dblR, dblH_Width, dblV_Width, Lay, C_Lay_Group)
+                        Call Element_Data_Set_2(Czukei, dblX, dblY, dblKaitenKaku, dblOffSetX, dblOffSetY, intLineType, intLineColor)
 
                         lngPgCount += 1
                         ProgressBar1.Value = CInt(lngI)
